@@ -87,8 +87,24 @@ Public NotInheritable Class About
         SetVisibles()
     End Sub
 
+    'stores the serial typed in only when tsGoInfo accepts it
+    Private Function fnLoadReg() As Boolean
+        Dim oTmp As New tsGoInfo(oInfo)
+        Dim strSN As String = tbxPart1.Text & tbxPart2.Text & tbxPart3.Text & tbxPart4.Text & tbxPart5.Text
+
+        If Not oTmp.isValid(strSN) Then Return False
+        Try
+            oInfo.SetSerialNo(strSN)
+        Catch ex As Exception
+            Return False
+        End Try
+        Return oTmp.isValid()
+    End Function
+
     Private Sub tbxPart1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbxPart1.TextChanged, tbxPart2.TextChanged, tbxPart3.TextChanged, tbxPart4.TextChanged, tbxPart5.TextChanged
         Dim mtb As MaskedTextBox = CType(sender, MaskedTextBox)
+        ' Mono raises TextChanged while the designer sets the mask, before the box has its name.
+        If mtb.Name.Length = 0 Then Exit Sub
         ' Reads the part number from the last character of the box name, so each box name must end
         ' in its digit 1 to 5.
         Select Case Convert.ToInt32(mtb.Name.ToString.Substring(mtb.Name.ToString.Length - 1, 1))

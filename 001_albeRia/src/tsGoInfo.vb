@@ -65,6 +65,15 @@ Public Class tsGoInfo
         Return bValid
     End Function
 
+    'checks the serial stored where tsInfo.GetSerialNo reads it, with the caller's settings in tsInfo
+    Public Function isValid() As Boolean
+        Return isValid(oInfo.GetSerialNo())
+    End Function
+
+    Friend Function isValid(ByVal strSN As String) As Boolean
+        Return isValid(strSN, oInfo(str_pKey), oInfo.AppCon2(str_pKey), oInfo.UseHash(str_pKey))
+    End Function
+
     Private Function BuildThisString(ByVal intPositions() As Integer, ByVal strElligible As String) As String
         Dim strValidFromChars As String = ""
         Dim iLoopCtr As Integer

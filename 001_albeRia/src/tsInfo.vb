@@ -160,6 +160,11 @@ Public Class tsInfo
         Return str_Returned
     End Function
 
+    'stores SN where GetSerialNo reads it
+    Friend Sub SetSerialNo(ByVal strSN As String)
+        Registry.LocalMachine.CreateSubKey("Software").CreateSubKey(strCompany).CreateSubKey(strForApplication).SetValue(strRegKey, strSN)
+    End Sub
+
     'selects the random characters
     'if IntSKipPosisions is nothing, then bChars is assumed to be unencrypted
     'if intSKipPositions is bdim'd, then bChar is assumed to be encrypted or tampered
