@@ -48,26 +48,26 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Opening or creating a workbook only refreshes the workbook list. Existing picks are kept.
     ''' </summary>
-    Private Sub meltemexApp_NewWorkbook(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook)
+    Private Sub meltemexApp_NewWorkbook(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook) Handles meltemexApp.NewWorkbook
         'Do not execute this if the newly created workbook is from a call to SaveText in UpdateTargetPickLists
         If Not boolUsingNewWorkbook Then UpdateSelectBoxes(Nothing)
     End Sub
-    Private Sub meltemexApp_WorkbookBeforeClose(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook, ByRef Cancel As Boolean)
+    Private Sub meltemexApp_WorkbookBeforeClose(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook, ByRef Cancel As Boolean) Handles meltemexApp.WorkbookBeforeClose
         ManagePicksFromAppEvent(Wb)
     End Sub
     ''' <summary>
     ''' A SaveAs can change the full path the picks were matched on, so it is treated like a close.
     ''' A plain save leaves the picks alone.
     ''' </summary>
-    Private Sub meltemexApp_WorkbookBeforeSave(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook, ByVal SaveAsUI As Boolean, ByRef Cancel As Boolean)
+    Private Sub meltemexApp_WorkbookBeforeSave(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook, ByVal SaveAsUI As Boolean, ByRef Cancel As Boolean) Handles meltemexApp.WorkbookBeforeSave
         'a Save includes a SaveAs; ignore it
         If SaveAsUI Then ManagePicksFromAppEvent(Wb)
     End Sub
-    Private Sub meltemexApp_WorkbookNewSheet(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook, ByVal Sh As Object)
+    Private Sub meltemexApp_WorkbookNewSheet(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook, ByVal Sh As Object) Handles meltemexApp.WorkbookNewSheet
         If Not wbkLibrary Is Nothing Then 'allows us to listen to events without worrying yet about our resource items
             ' Here the match is by object identity, and the lists are rebuilt only for the
             ' workbook that gained a sheet.
-            If wbkLibrary Is Wb Then PopulateLibrarySelections(cbPhraseSht.SelectedValue.ToString)
+            If wbkLibrary Is Wb Then PopulateLibrarySelections(cbPhraseSht.Text)
         End If
         If Not wbkTarget Is Nothing Then
             If wbkTarget Is Wb Then PopulateTargetSelections()
@@ -76,7 +76,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' A newly opened workbook only needs to appear in the workbook list.
     ''' </summary>
-    Private Sub meltemexApp_WorkbookOpen(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook)
+    Private Sub meltemexApp_WorkbookOpen(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook) Handles meltemexApp.WorkbookOpen
         UpdateSelectBoxes(Nothing)
     End Sub
 
@@ -388,7 +388,7 @@ ErrorProcError:
     Private Sub btnPhraseLibrary_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
                                         Handles btnPhraseLibrary.Click
         On Error GoTo ErrorProcError
-10:     If FileDialogRequested(wbkLibrary) Then
+10:     If FileDialogRequested(wbkLibrary, dlgFindLibrary) Then
 20:         boolGuessLibrary = True
 30:         If wbkLibrary Is Nothing Then
 40:             MsgBox(My.Resources.PsMessages.lbl_022, MsgBoxStyle.Critical, "Error")

@@ -27,6 +27,14 @@ Private Const strCurrencySfx As String = ""
 Private Const meltemexMode As String = "Normal"
 
 ''' <summary>
+''' Values for StringEndsLike's iWithinLastChars. ssEndsWith = 6 lets ".xl" pass in names ending
+''' .xls, .xlsx and .xlsm.
+''' </summary>
+Public Enum ComparisonModes
+ssEndsWith = 6
+End Enum
+
+''' <summary>
 ''' Each corner uses radRadiusMain unless its own override is above 0; the top-left corner has no
 ''' override. A main radius below 1 forces 1 on every corner before overrides apply.
 ''' </summary>
