@@ -582,7 +582,8 @@ Namespace albeRia
 
                 'This is similar to the label style below.  For quicker redraw,  it would be better
                 'to redraw just the one line
-                gpUs.CompositingMode = CompositingMode.SourceCopy 'helps when using special colors against a background
+                ' Mono's libgdiplus paints SourceCopy fills black, so Mono keeps the default mode.
+                If Type.GetType("Mono.Runtime") Is Nothing Then gpUs.CompositingMode = CompositingMode.SourceCopy 'helps when using special colors against a background
                 ' The SourceCopy set above is still active. This fill therefore replaces pixels
                 ' with fully transparent ones instead of leaving them, and the path fill below
                 ' overwrites instead of blending.
@@ -929,7 +930,8 @@ Namespace albeRia
                 Else
                     ' Set only in this branch, and it stays in effect for the path fill below,
                     ' which then overwrites instead of blending.
-                    gpUs.CompositingMode = CompositingMode.SourceCopy 'helps when using special colors against a background
+                    ' Mono's libgdiplus paints SourceCopy fills black, so Mono keeps the default mode.
+                    If Type.GetType("Mono.Runtime") Is Nothing Then gpUs.CompositingMode = CompositingMode.SourceCopy 'helps when using special colors against a background
                     gpUs.Clear(clrTranslucent)
                 End If
                 '-------------------------------------------------------------------------

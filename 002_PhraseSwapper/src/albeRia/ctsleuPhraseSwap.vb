@@ -366,6 +366,9 @@ Public Class ctsleuPhraseSwap
 
             oForm.cbxIgnoreHiddenCells.Checked = boolDoHiddenCells
             oForm.cbxAskBySheet.Checked = boolAskBySheet
+            oForm.cbxPivotSrcCols.Checked = boolPivotSourceHeaders
+            oForm.tbxKeyPhraseCol.Text = SourceColumn.ToString
+            oForm.tbxReplaceCol.Text = ResultColumn.ToString
 
             oForm.ListExcelItems = intExcelMRU
             oForm.ListTargetItems = intTargetMRU

@@ -268,7 +268,8 @@ Namespace albeRia
                     Else
                         ' Set only here, and it stays active for the path fill below, which then
                         ' overwrites instead of blending.
-                        gpUs.CompositingMode = CompositingMode.SourceCopy 'helps when using special colors against a background
+                        ' Mono's libgdiplus paints SourceCopy fills black, so Mono keeps the default mode.
+                        If Type.GetType("Mono.Runtime") Is Nothing Then gpUs.CompositingMode = CompositingMode.SourceCopy 'helps when using special colors against a background
                         gpUs.Clear(clrTranslucent)
                     End If
                     '-------------------------------------------------------------------------

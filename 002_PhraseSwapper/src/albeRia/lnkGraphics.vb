@@ -156,7 +156,8 @@ Public Class lnkGraphics
             Else
                 ' The mode stays set for the fill below, so the path's pixels replace the cleared
                 ' colour instead of blending with it.
-                oGraphics.CompositingMode = CompositingMode.SourceCopy
+                ' Mono's libgdiplus paints SourceCopy fills black, so Mono keeps the default mode.
+                If Type.GetType("Mono.Runtime") Is Nothing Then oGraphics.CompositingMode = CompositingMode.SourceCopy
                 oGraphics.Clear(clrTranslucent)
             End If
 
