@@ -617,7 +617,7 @@ ErrorProcError:
         ClearLibraryPicks()
         ' Swap stays available only while a library is loaded and Acquire is enabled, which in
         ' turn needs a target.
-        btnSwap.Enabled = ((Not oPhrase.Library Is Nothing)) And btnAcquire.Enabled
+        btnSwap.Enabled = ((Not oPhrase.Library.LibraryWorkbook Is Nothing)) And btnAcquire.Enabled
     End Sub
     Private Sub txtPhraseRepos_DragDrop(ByVal sender As Object, _
                                   ByVal e As System.Windows.Forms.DragEventArgs) _

@@ -342,6 +342,10 @@ L1:
         frmOptions.oPhraseSwap = Me.oPhrase
         frmOptions.Refresh()
         frmOptions.ShowDialog()
+        ' The dialog changed oPhrase only; the recent-file counts reach the menus here.
+        ListExcelItems = oPhrase.ListExcelItems
+        ListTargetItems = oPhrase.ListTargetItems
+        ListLibraryItems = oPhrase.ListLibraryItems
     End Sub
 
     Private Sub ShowAbout()

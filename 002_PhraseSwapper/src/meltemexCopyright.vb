@@ -897,9 +897,9 @@ JumpFail:
                                Optional ByVal boolSecurityRestore As Boolean = True, _
                                Optional ByVal boolForceMacrosOff As Boolean = False) As Microsoft.Office.Interop.Excel.Workbook
 
-        ' LastIndexOf gives -1 when there is no backslash, so strOpenName below is then the whole
-        ' of strFullName.
-        Dim intOpenNamePos As Integer = strFullName.LastIndexOf("\")
+        ' LastIndexOfAny gives -1 when there is no slash of either kind, so strOpenName below is
+        ' then the whole of strFullName.
+        Dim intOpenNamePos As Integer = strFullName.LastIndexOfAny({"\"c, "/"c})
         Dim oWBFound As Microsoft.Office.Interop.Excel.Workbook
         Dim boolAlreadyOpen As Boolean
         Dim oRefOpen As Microsoft.Office.Interop.Excel.Workbook = Nothing

@@ -23,6 +23,9 @@ Friend Module FormHost
 
     Friend Function StartForm() As frmMain
         SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        For Each frmLeft As frmMain In Application.OpenForms.OfType(Of frmMain).ToArray
+            frmLeft.Close()
+        Next
         Dialogs.Clear()
         Answers.Clear()
         If Not boolHooked Then AddHandler Application.Idle, AddressOf AnswerDialogs

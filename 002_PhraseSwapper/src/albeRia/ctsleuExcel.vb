@@ -248,9 +248,9 @@ Public Class ctsleuExcel
         'substring filename only, decide what to do with it.
         'these are handled as Excel files.
         If strSelectedFile.Length > 0 Then
-            ' When there is no backslash, LastIndexOf gives -1 and Substring(0) keeps the whole
-            ' string. "C:\Data\book.xlsx" becomes "book.xlsx".
-            Dim intSlash As Integer = strSelectedFile.LastIndexOf("\")
+            ' When there is no slash of either kind, LastIndexOfAny gives -1 and Substring(0) keeps
+            ' the whole string. "C:\Data\book.xlsx" and "/data/book.xlsx" become "book.xlsx".
+            Dim intSlash As Integer = strSelectedFile.LastIndexOfAny({"\"c, "/"c})
             strSelectedFile = strSelectedFile.Substring(intSlash + 1)
         End If
         If Not pbBar Is Nothing Then

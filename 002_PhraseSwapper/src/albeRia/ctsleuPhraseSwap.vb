@@ -391,6 +391,17 @@ Public Class ctsleuPhraseSwap
     ''' </summary>
     Public Property ListExcelItems() As Integer
         Get
+            Return intExcelMRU
+        End Get
+        Set(ByVal value As Integer)
+            If value >= 0 And value < 25 Then
+                intExcelMRU = value
+            End If
+        End Set
+    End Property
+
+    Public Property ListTargetItems() As Integer
+        Get
             Return intTargetMRU
         End Get
         Set(ByVal value As Integer)
@@ -400,24 +411,13 @@ Public Class ctsleuPhraseSwap
         End Set
     End Property
 
-    Public Property ListTargetItems() As Integer
+    Public Property ListLibraryItems() As Integer
         Get
             Return intLibraryMRU
         End Get
         Set(ByVal value As Integer)
             If value >= 0 And value < 25 Then
                 intLibraryMRU = value
-            End If
-        End Set
-    End Property
-
-    Public Property ListLibraryItems() As Integer
-        Get
-            Return intExcelMRU
-        End Get
-        Set(ByVal value As Integer)
-            If value >= 0 And value < 25 Then
-                intExcelMRU = value
             End If
         End Set
     End Property
@@ -828,9 +828,9 @@ L1:
         intLocSearched = 0
         intPhrasesFound = 0
         intSwapsMade = 0
-        ' Taken before acquiring, so PhrasesFound is the number of rows added. For example, 40
-        ' rows before and 52 after give 12.
-        intLibrarySize = varPhrases.GetLength(1)
+        ' Taken before acquiring, so PhrasesFound is the number of key phrases added. For example,
+        ' 40 before and 52 after give 12. Blank rows (an empty library loads as one) are reused.
+        intLibrarySize = Array.FindAll(strSyncList, Function(strKey) strKey <> "").Length
 
         For Each oSht In wbkSource.Worksheets
 
@@ -972,7 +972,7 @@ L1:
         End If
 
 L0:
-        intPhrasesFound = varPhrases.GetLength(1) - intLibrarySize
+        intPhrasesFound = Array.FindAll(strSyncList, Function(strKey) strKey <> "").Length - intLibrarySize
 
         If Not lblUpdateStatus Is Nothing Then
             oUtility.LoadLabel(lblUpdateStatus, My.Resources.PsMessages.lbl_045, True)
@@ -2387,9 +2387,9 @@ L1:
                             If Not boolFound Then
                                 strNewOriginalFormat = ""
                                 strOriginalFormat = ""
-                                ' Formula1 is converted from A1 to R1C1 with absolute references
-                                ' before lookup, and the converted text is what Modify receives.
-                                strFormat = meltemexApp.ConvertFormula(formatcondition.Formula1.ToString(), Excel.XlReferenceStyle.xlA1, Excel.XlReferenceStyle.xlR1C1, True)
+                                ' Formula1 is looked up as it reads, and Modify receives it in the
+                                ' same reference style.
+                                strFormat = formatcondition.Formula1.ToString()
                                 strNewFormat = strFormat
                                 If Not HasExcludedFormulas(strFormat, strSwapExclusionList) Then
                                     strNewFormat = BuildPhraseFromParts(strFormat, True, Chr(34), varPhraseList)
@@ -2399,7 +2399,7 @@ L1:
                                 ' Formula2 often does not exist. Reading it then raises, Resume
                                 ' Next leaves strNewOriginalFormat empty, and only Formula1 is
                                 ' rewritten below.
-                                strNewOriginalFormat = meltemexApp.ConvertFormula(formatcondition.Formula2.ToString(), Excel.XlReferenceStyle.xlA1, Excel.XlReferenceStyle.xlR1C1, True)
+                                strNewOriginalFormat = formatcondition.Formula2.ToString()
                                 ' do not add record unless there is a valid format
                                 If strNewOriginalFormat.Length > 0 Then
                                     strOriginalFormat = strNewOriginalFormat
@@ -2555,12 +2555,12 @@ L1:
 
                                         If boolGO Then
                                             intSwapsMade = intSwapsMade + 1
-                                            ' An array formula is written only from the top-left
-                                            ' cell of its array, through FormulaArray. The other
+                                            ' An array formula is written to its whole array from
+                                            ' the top-left cell, through FormulaArray. The other
                                             ' cells of the same array are passed over.
                                             If meltemex.HasArray.Equals(True) Then
                                                 If meltemex.Column = CType(meltemex.CurrentArray.Cells(1, 1), Excel.Range).Column AndAlso meltemex.Row = CType(meltemex.CurrentArray.Cells(1, 1), Excel.Range).Row Then
-                                                    meltemex.FormulaArray = strNewFormula
+                                                    meltemex.CurrentArray.FormulaArray = strNewFormula
                                                 End If
                                             Else
                                                 meltemex.Formula = strNewFormula
