@@ -6,12 +6,14 @@ Imports Excel = Microsoft.Office.Interop.Excel
 ' Acquire and Swap, started from the form as a user starts them.
 Public Class RunTests
 
-    Private Shared Function PickTarget(ByVal frm As frmMain, ByVal strPath As String) As String
+    ' Opens a workbook and makes it the target or the library with that button.
+    Private Shared Function Pick(ByVal btnRole As Button, ByVal strPath As String) As String
+        Dim frm As frmMain = DirectCast(btnRole.FindForm(), frmMain)
         Dim strName As String = IO.Path.GetFileName(strPath)
         frm.OpenTheFile(strPath)
         frm.lstOpenWbks.SelectedItem = strName
         Fire(frm.lstOpenWbks, "Click")
-        frm.btnTarget.PerformClick()
+        btnRole.PerformClick()
         Pump()
         Return strName
     End Function
@@ -45,7 +47,7 @@ Public Class RunTests
                                                              wb.DefinedNames.Add("Greeting", """Hello there""")
                                                          End Sub)
         Dim frm As frmMain = StartForm()
-        PickTarget(frm, strPath)
+        Pick(frm.btnTarget, strPath)
 
         frm.btnAcquire.PerformClick()
         WaitForRun(frm)
@@ -73,7 +75,7 @@ Public Class RunTests
                                                            Next
                                                        End Sub)
         Dim frm As frmMain = StartForm()
-        PickTarget(frm, strPath)
+        Pick(frm.btnTarget, strPath)
 
         frm.btnAcquire.PerformClick()
         WaitForRun(frm)
@@ -105,25 +107,15 @@ Public Class RunTests
                                  End Sub)
     End Function
 
-    Private Shared Function PickLibrary(ByVal frm As frmMain, ByVal strPath As String) As String
-        Dim strName As String = IO.Path.GetFileName(strPath)
-        frm.OpenTheFile(strPath)
-        frm.lstOpenWbks.SelectedItem = strName
-        Fire(frm.lstOpenWbks, "Click")
-        frm.btnLibrary.PerformClick()
-        Pump()
-        Return strName
-    End Function
-
     <Fact>
     Public Sub AcquireAddsThePickedSheetsToThePickedLibrary()
         Dim frm As frmMain = StartForm()
-        PickTarget(frm, MakeBook("picks.xlsx", Sub(wb)
+        Pick(frm.btnTarget, MakeBook("picks.xlsx", Sub(wb)
                                                    wb.AddWorksheet("Shown").Cell("A1").Value = "Seen words"
                                                    wb.AddWorksheet("Secret").Cell("A1").Value = "Hidden words"
                                                    wb.Worksheet("Secret").Hide()
                                                End Sub))
-        Dim strLibrary As String = PickLibrary(frm, MakeBook("picks-lib.xlsx", AddressOf FillGlossary))
+        Dim strLibrary As String = Pick(frm.btnLibrary, MakeBook("picks-lib.xlsx", AddressOf FillGlossary))
 
         ' A hidden sheet picked by name is searched; "visible sheets" leaves it out.
         For Each strPick As String In {"Secret", PsMessages.Sel_003}
@@ -155,8 +147,8 @@ Public Class RunTests
                                                             wb.DefinedNames.Add("Status", """In stock""")
                                                         End Sub)
         Dim frm As frmMain = StartForm()
-        PickTarget(frm, strTarget)
-        PickLibrary(frm, MakeBook("swap-lib.xlsx", AddressOf FillGlossary))
+        Pick(frm.btnTarget, strTarget)
+        Pick(frm.btnLibrary, MakeBook("swap-lib.xlsx", AddressOf FillGlossary))
         frm.cbRange.SelectedItem = "Terms"
         Pump()
 
@@ -182,8 +174,8 @@ Public Class RunTests
     <Fact>
     Public Sub SwapTakesTheLibraryBySheetAndCellOrByNameWithColumnsByNumberOrHeading()
         Dim frm As frmMain = StartForm()
-        PickTarget(frm, SwapTarget("swap-cell.xlsx"))
-        PickLibrary(frm, MakeBook("swap-cell-lib.xlsx", AddressOf FillGlossary))
+        Pick(frm.btnTarget, SwapTarget("swap-cell.xlsx"))
+        Pick(frm.btnLibrary, MakeBook("swap-cell-lib.xlsx", AddressOf FillGlossary))
         frm.cbPhraseSht.SelectedItem = "Glossary"
         frm.txtCellRef.Text = "B3"
         frm.tbxKeyPhraseCol.Text = "1"
@@ -194,7 +186,7 @@ Public Class RunTests
         Assert.Equal("Prix unitaire", OpenBook("swap-cell.xlsx").Worksheets("Stock").Range("A1").Value)
 
         ' By heading: the pickers list the row above the named range.
-        PickTarget(frm, SwapTarget("swap-heading.xlsx"))
+        Pick(frm.btnTarget, SwapTarget("swap-heading.xlsx"))
         frm.cbRange.SelectedItem = "Terms"
         frm.cbxHasHeaders.Checked = True
         Assert.Equal({"Key", "French", "German"}, Items(frm.cbReplaceCol.Items))
@@ -208,8 +200,8 @@ Public Class RunTests
     <Fact>
     Public Sub SwapNeverReplacesFlaggedValuesOrAnyFormulaWhenTold()
         Dim frm As frmMain = StartForm()
-        PickTarget(frm, SwapTarget("swap-never.xlsx"))
-        PickLibrary(frm, MakeBook("swap-never-lib.xlsx", AddressOf FillGlossary))
+        Pick(frm.btnTarget, SwapTarget("swap-never.xlsx"))
+        Pick(frm.btnLibrary, MakeBook("swap-never-lib.xlsx", AddressOf FillGlossary))
         frm.cbRange.SelectedItem = "Terms"
         frm.cbxCheckValWUser.Checked = True
         frm.txtValFlag.Text = "keep"
@@ -231,8 +223,8 @@ Public Class RunTests
     <Fact>
     Public Sub CancelStopsTheRunAndGivesTheFormBack()
         Dim frm As frmMain = StartForm()
-        PickTarget(frm, SwapTarget("swap-cancel.xlsx"))
-        PickLibrary(frm, MakeBook("swap-cancel-lib.xlsx", AddressOf FillGlossary))
+        Pick(frm.btnTarget, SwapTarget("swap-cancel.xlsx"))
+        Pick(frm.btnLibrary, MakeBook("swap-cancel-lib.xlsx", AddressOf FillGlossary))
         frm.cbRange.SelectedItem = "Terms"
         ' The run reports "loading library" before it reaches the first sheet: cancel then.
         AddHandler frm.lblStatus.TextChanged, Sub()
