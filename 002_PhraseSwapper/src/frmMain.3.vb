@@ -180,8 +180,9 @@ Partial Public Class frmMain
         For Each oName As Excel.Name In wbkLibrary.Names
             Try
                 ' A named formula has no range and is left out, as are print ranges.
-                If (strSheet.Length = 0 OrElse oName.RefersToRange.Worksheet.Name = strSheet) AndAlso _
-                    Not oName.RefersToRange Is Nothing AndAlso Not oName.Name Like "*Print_*" Then strNames.Add(oName.Name)
+                Dim rngNamed As Excel.Range = oName.RefersToRange
+                If Not rngNamed Is Nothing AndAlso (strSheet.Length = 0 OrElse rngNamed.Worksheet.Name = strSheet) AndAlso _
+                    Not oName.Name Like "*Print_*" Then strNames.Add(oName.Name)
             Catch ex As Exception
             End Try
         Next

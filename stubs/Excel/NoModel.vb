@@ -4,8 +4,8 @@
 
 Namespace Microsoft.Office.Interop.Excel
 
-    ''' <summary>The drawing objects of a sheet or chart: none here.</summary>
-    Public Class Shapes
+    ''' <summary>A collection that ClosedXML cannot fill: it counts and yields nothing.</summary>
+    Public MustInherit Class NoItems
         Implements IEnumerable
 
         Friend Sub New()
@@ -18,62 +18,28 @@ Namespace Microsoft.Office.Interop.Excel
         End Property
 
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return Enumerable.Empty(Of Shape)().GetEnumerator()
+            Return Enumerable.Empty(Of Object)().GetEnumerator()
         End Function
+    End Class
+
+    ''' <summary>The drawing objects of a sheet or chart: none here.</summary>
+    Public Class Shapes
+        Inherits NoItems
     End Class
 
     ''' <summary>The OLE and ActiveX controls of a sheet or chart: none here.</summary>
     Public Class OLEObjects
-        Implements IEnumerable
-
-        Friend Sub New()
-        End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return 0
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return Enumerable.Empty(Of OLEObject)().GetEnumerator()
-        End Function
+        Inherits NoItems
     End Class
 
     ''' <summary>The charts embedded in a sheet: none here.</summary>
     Public Class ChartObjects
-        Implements IEnumerable
-
-        Friend Sub New()
-        End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return 0
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return Enumerable.Empty(Of ChartObject)().GetEnumerator()
-        End Function
+        Inherits NoItems
     End Class
 
     ''' <summary>The pivot tables of a sheet: none here.</summary>
     Public Class PivotTables
-        Implements IEnumerable
-
-        Friend Sub New()
-        End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return 0
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return Enumerable.Empty(Of PivotTable)().GetEnumerator()
-        End Function
+        Inherits NoItems
     End Class
 
     Public MustInherit Class GroupShapes
