@@ -448,7 +448,7 @@ L1:
                     Dim intCount As Integer = 0
                     Dim intOffsetHeader As Integer = -1
                     If LibraryRange.Row = 1 Then
-                        intOffsetHeader = 1
+                        intOffsetHeader = 0
                     End If
                     ' The array is sized to the cell count so that every header fits. Duplicate
                     ' header text is stored only once.

@@ -268,7 +268,6 @@ Partial Class frmMain
         '
         'lblReplaceApprovals
         '
-        Me.lblReplaceApprovals.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.lblReplaceApprovals.AutoSize = True
         Me.lblReplaceApprovals.Cursor = System.Windows.Forms.Cursors.Hand
         Me.lblReplaceApprovals.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Underline, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -584,7 +583,6 @@ Partial Class frmMain
         '
         'pnlSwap
         '
-        Me.pnlSwap.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.pnlSwap.AutoSize = True
         Me.pnlSwap.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
         Me.pnlSwap.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D

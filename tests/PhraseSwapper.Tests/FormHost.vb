@@ -64,12 +64,16 @@ Friend Module FormHost
     ''' <summary>Waits for the background run to end and the form to take it back.</summary>
     Friend Sub WaitForRun(ByVal frm As frmMain)
         Dim dteLimit As Date = Now.AddSeconds(60)
-        Pump()
-        Do While (frm.bac_Worker.IsBusy OrElse frm.btn_Interrupt.Visible) AndAlso Now < dteLimit
-            Application.DoEvents()
-            Thread.Sleep(10)
-        Loop
-        Pump()
+        ' A question the run asks opens inside DoEvents, where Mono raises no Idle: a timer answers it.
+        Using tmrAnswer As New System.Windows.Forms.Timer With {.Interval = 50, .Enabled = True}
+            AddHandler tmrAnswer.Tick, AddressOf AnswerDialogs
+            Pump()
+            Do While (frm.bac_Worker.IsBusy OrElse frm.btn_Interrupt.Visible) AndAlso Now < dteLimit
+                Application.DoEvents()
+                Thread.Sleep(10)
+            Loop
+            Pump()
+        End Using
     End Sub
 
     ''' <summary>Raises a control's event as a user's action would, e.g. Fire(lst, "DoubleClick").</summary>

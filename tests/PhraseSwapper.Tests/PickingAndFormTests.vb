@@ -129,6 +129,8 @@ Public Class PickingAndFormTests
     Public Sub AWorkbookDraggedFromTheListAndDroppedOnTheLibraryBoxBecomesTheLibrary()
         Dim frm As frmMain = StartForm()
         frm.OpenTheFile(Book("dragged.xlsx"))
+        ' The list holds every workbook the tests before opened: the item is scrolled into view.
+        frm.lstOpenWbks.TopIndex = frm.lstOpenWbks.Items.IndexOf("dragged.xlsx")
         Dim rect As Rectangle = frm.lstOpenWbks.GetItemRectangle(frm.lstOpenWbks.Items.IndexOf("dragged.xlsx"))
         Dim oDragged As Object = Nothing
         Fire(frm.lstOpenWbks, "MouseDown", New MouseEventArgs(MouseButtons.Left, 1, rect.X + 5, rect.Y + 2, 0))
@@ -210,6 +212,10 @@ Public Class PickingAndFormTests
         Fire(frm.lblCheckFor, "Click")
         Fire(frm.lblReplaceApprovals, "Click")
         Assert.True(frm.pnlCheckFor.Visible AndAlso frm.pnlSwap.Visible)
+        ' The swap link and its panel lie where their holder shows them.
+        For Each ctl As Control In {frm.lblReplaceApprovals, frm.pnlSwap}
+            Assert.True(frm.pnlSwapPicks.Height > 0 AndAlso frm.pnlSwapPicks.ClientRectangle.Contains(ctl.Bounds), ctl.Name)
+        Next
         Assert.Equal({PsMessages.lbl_037, PsMessages.lbl_038}, {frm.lblCheckFor.Text, frm.lblReplaceApprovals.Text})
 
         Fire(frm.lblCheckFor, "Click")

@@ -107,6 +107,11 @@ Public Class RunTests
                                  End Sub)
     End Function
 
+    ''' <summary>The text of the question a message box asks.</summary>
+    Private Shared Function Question(ByVal m As Form) As String
+        Return CStr(m.GetType.GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(m))
+    End Function
+
     <Fact>
     Public Sub AcquireAddsThePickedSheetsToThePickedLibrary()
         Dim frm As frmMain = StartForm()
@@ -194,6 +199,16 @@ Public Class RunTests
         frm.btnSwap.PerformClick()
         WaitForRun(frm)
         Assert.Equal("Stückpreis", OpenBook("swap-heading.xlsx").Worksheets("Stock").Range("A1").Value)
+
+        ' A named range from A1 holds its headings in its own first row.
+        Pick(frm.btnLibrary, MakeBook("swap-heading-a1-lib.xlsx", Sub(wb)
+                                                                      wb.AddWorksheet("Pairs").Cell("A1").InsertData({New Object() {"Key", "Replacement"},
+                                                                                                                      New Object() {"Total Revenue", "Gross Income"}})
+                                                                      wb.DefinedNames.Add("Headed", "Pairs!$A$1:$B$2")
+                                                                  End Sub))
+        frm.cbRange.SelectedItem = "Headed"
+        Assert.Equal({"Key", "Replacement"}, Items(frm.cbKeyPhraseCol.Items))
+        Assert.Equal({"Key", "Replacement"}, Items(frm.cbReplaceCol.Items))
         EndForm(frm)
     End Sub
 
@@ -238,6 +253,61 @@ Public Class RunTests
         Assert.Equal(PsMessages.lbl_049, frm.lblStatus.Text)
         Assert.False(frm.btn_Interrupt.Visible)
         Assert.True(frm.btnCancel.Visible AndAlso frm.btnSwap.Enabled AndAlso frm.btnAcquire.Enabled)
+        EndForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub SwapAsksTheUserForEachLabelWhenToldAndKeepsEachAnswer()
+        Dim frm As frmMain = StartForm()
+        Pick(frm.btnTarget, MakeBook("swap-ask.xlsx", Sub(wb)
+                                                          Dim wsStock As IXLWorksheet = wb.AddWorksheet("Stock")
+                                                          wsStock.Cell("A1").Value = "Unit price"
+                                                          wsStock.Cell("A2").Value = "In stock"
+                                                          wsStock.Cell("A1").CreateComment().AddText("check")
+                                                          wsStock.Cell("A2").CreateComment().AddText("check")
+                                                      End Sub))
+        Pick(frm.btnLibrary, MakeBook("swap-ask-lib.xlsx", AddressOf FillGlossary))
+        frm.cbRange.SelectedItem = "Terms"
+        frm.cbxCheckValWUser.Checked = True
+        frm.txtValFlag.Text = "check"
+        Answers("MessageBoxForm") = Sub(m) m.DialogResult = If(Question(m).Contains("$A$1"), DialogResult.Yes, DialogResult.No)
+
+        frm.btnSwap.PerformClick()
+        WaitForRun(frm)
+
+        Dim ws As Excel.Worksheet = OpenBook("swap-ask.xlsx").Worksheets("Stock")
+        Assert.Equal({"Prix unitaire", "In stock"}, {ws.Range("A1").Value, ws.Range("A2").Value})
+        Assert.Equal({PsMessages.lbl_011, PsMessages.lbl_011}, Dialogs.Where(Function(d) d.GetType.Name = "MessageBoxForm").Select(Function(d) d.Text).ToArray)
+        EndForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub ACancelledAcquireAsksWhetherToSaveThePhrasesFoundSoFar()
+        Dim frm As frmMain = StartForm()
+        Pick(frm.btnTarget, MakeBook("acquire-cancel.xlsx", Sub(wb)
+                                                                wb.AddWorksheet("First").Cell("A1").Value = "Early words"
+                                                                wb.AddWorksheet("Second").Cell("A1").Value = "Late words"
+                                                            End Sub))
+        ' Cancel once the first sheet is done, and save what it gave.
+        AddHandler frm.lblStatus.TextChanged, Sub()
+                                                  If frm.lblStatus.Text = PsMessages.lbl_033 & """First""." Then frm.btn_Interrupt.PerformClick()
+                                              End Sub
+        Dim strAsked As String = ""
+        Answers("MessageBoxForm") = Sub(m)
+                                        strAsked = Question(m)
+                                        m.DialogResult = DialogResult.Yes
+                                    End Sub
+
+        frm.btnAcquire.PerformClick()
+        WaitForRun(frm)
+
+        Assert.Contains(PsMessages.lbl_078, strAsked)
+        Dim lstKeys As List(Of String) = LibraryKeys(frm.txtPhraseRepos.Text, PsMessages.lbl_044, "B3")
+        Assert.Contains("Early words", lstKeys)
+        Assert.DoesNotContain("Late words", lstKeys)
+        Assert.Equal(PsMessages.lbl_064, frm.lblStatus.Text)
+        Assert.False(frm.btn_Interrupt.Visible)
+        Assert.True(frm.btnAcquire.Enabled)
         EndForm(frm)
     End Sub
 

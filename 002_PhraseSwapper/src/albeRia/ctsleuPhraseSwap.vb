@@ -608,6 +608,17 @@ L1:
     End Property
 
     ''' <summary>
+    ''' Visual Basic's MsgBox, shown on the form's thread: a run works on the BackgroundWorker's
+    ''' thread, and the answer goes back to it.
+    ''' </summary>
+    Private Function MsgBox(ByVal Prompt As Object, Optional ByVal Buttons As MsgBoxStyle = MsgBoxStyle.OkOnly, Optional ByVal Title As Object = Nothing) As MsgBoxResult
+        If lblUpdateStatus IsNot Nothing AndAlso lblUpdateStatus.InvokeRequired Then
+            Return CType(lblUpdateStatus.Invoke(New Func(Of Object, MsgBoxStyle, Object, MsgBoxResult)(AddressOf Interaction.MsgBox), Prompt, Buttons, Title), MsgBoxResult)
+        End If
+        Return Interaction.MsgBox(Prompt, Buttons, Title)
+    End Function
+
+    ''' <summary>
     ''' Runs one acquire or swap over wbkSource. It needs a library range, a target workbook and
     ''' NoGo False. Returns True once AccumPhrases has run, cancelled runs included, and False
     ''' otherwise.
