@@ -50,6 +50,16 @@ Friend Module FormHost
         Next
     End Sub
 
+    ''' <summary>The text a message box shows.</summary>
+    Friend Function MessageText(ByVal m As Form) As String
+        Return CStr(m.GetType.GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(m))
+    End Function
+
+    ''' <summary>The titles of the message boxes shown so far.</summary>
+    Friend Function MessageTitles() As String()
+        Return Dialogs.Where(Function(d) d.GetType.Name = "MessageBoxForm").Select(Function(d) d.Text).ToArray
+    End Function
+
     Friend Function DialogTitles() As String()
         Return Dialogs.Select(Function(d) d.Text).ToArray
     End Function

@@ -38,10 +38,6 @@ Public Class OptionsAndRecentTests
         Return {d.txtNumRecent.Text, d.txtNumTarget.Text, d.txtNumLibrary.Text, d.txtMinPhraseLen.Text, d.txtMaxPhraseLen.Text}
     End Function
 
-    Private Shared Function Messages() As String()
-        Return Dialogs.Where(Function(d) d.GetType.Name = "MessageBoxForm").Select(Function(d) d.Text).ToArray
-    End Function
-
     ''' <summary>Function names as a (sorted) exclusion list shows them.</summary>
     Private Shared Function Sorted(ByVal ParamArray strNames() As String) As String
         Return String.Join(",", strNames.OrderBy(Function(s) s))
@@ -147,7 +143,7 @@ Public Class OptionsAndRecentTests
                             strLists = {String.Join(",", Items(d.lstAcquireFuncExclud.Items)), String.Join(",", Items(d.lstSwapFuncExclud.Items)), d.txtAcquireFuncExclud.Text & d.txtSwapFuncExclud.Text}
                         End Sub)
 
-        Assert.Equal({PsMessages.lbl_028, PsMessages.lbl_028}, Messages())
+        Assert.Equal({PsMessages.lbl_028, PsMessages.lbl_028}, MessageTitles())
         Assert.Equal({Sorted(Fn_001, Fn_002, Fn_003, Fn_004), Sorted(Fn_001, Fn_002, Fn_003, Fn_004, "MY_FN2"), ""}, strLists)
         EndForm(frm)
     End Sub
@@ -181,7 +177,7 @@ Public Class OptionsAndRecentTests
             ClickEntry(mnu, strPath)
             Assert.DoesNotContain(strPath, Listed(mnu))
         Next
-        Assert.Equal({PsMessages.lbl_029, PsMessages.lbl_029, PsMessages.lbl_029}, Messages())
+        Assert.Equal({PsMessages.lbl_029, PsMessages.lbl_029, PsMessages.lbl_029}, MessageTitles())
         EndForm(frm)
     End Sub
 

@@ -22,7 +22,7 @@ Public Class PickingAndFormTests
 
     ''' <summary>The texts of the message boxes shown so far.</summary>
     Private Shared Function Messages() As String()
-        Return Dialogs.Where(Function(d) d.GetType.Name = "MessageBoxForm").Select(Function(d) CStr(Field(d, d.GetType, "msgbox_text"))).ToArray
+        Return Dialogs.Where(Function(d) d.GetType.Name = "MessageBoxForm").Select(AddressOf MessageText).ToArray
     End Function
 
     Private Shared Function Recent(ByVal mnu As ToolStripMenuItem) As String()

@@ -107,11 +107,6 @@ Public Class RunTests
                                  End Sub)
     End Function
 
-    ''' <summary>The text of the question a message box asks.</summary>
-    Private Shared Function Question(ByVal m As Form) As String
-        Return CStr(m.GetType.GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(m))
-    End Function
-
     <Fact>
     Public Sub AcquireAddsThePickedSheetsToThePickedLibrary()
         Dim frm As frmMain = StartForm()
@@ -270,14 +265,14 @@ Public Class RunTests
         frm.cbRange.SelectedItem = "Terms"
         frm.cbxCheckValWUser.Checked = True
         frm.txtValFlag.Text = "check"
-        Answers("MessageBoxForm") = Sub(m) m.DialogResult = If(Question(m).Contains("$A$1"), DialogResult.Yes, DialogResult.No)
+        Answers("MessageBoxForm") = Sub(m) m.DialogResult = If(MessageText(m).Contains("$A$1"), DialogResult.Yes, DialogResult.No)
 
         frm.btnSwap.PerformClick()
         WaitForRun(frm)
 
         Dim ws As Excel.Worksheet = OpenBook("swap-ask.xlsx").Worksheets("Stock")
         Assert.Equal({"Prix unitaire", "In stock"}, {ws.Range("A1").Value, ws.Range("A2").Value})
-        Assert.Equal({PsMessages.lbl_011, PsMessages.lbl_011}, Dialogs.Where(Function(d) d.GetType.Name = "MessageBoxForm").Select(Function(d) d.Text).ToArray)
+        Assert.Equal({PsMessages.lbl_011, PsMessages.lbl_011}, MessageTitles())
         EndForm(frm)
     End Sub
 
@@ -294,7 +289,7 @@ Public Class RunTests
                                               End Sub
         Dim strAsked As String = ""
         Answers("MessageBoxForm") = Sub(m)
-                                        strAsked = Question(m)
+                                        strAsked = MessageText(m)
                                         m.DialogResult = DialogResult.Yes
                                     End Sub
 
