@@ -297,6 +297,7 @@ Public Class RunTests
         WaitForRun(frm)
 
         Assert.Contains(PsMessages.lbl_078, strAsked)
+        Assert.Equal({"PhraseSwapper"}, MessageTitles())
         Dim lstKeys As List(Of String) = LibraryKeys(frm.txtPhraseRepos.Text, PsMessages.lbl_044, "B3")
         Assert.Contains("Early words", lstKeys)
         Assert.DoesNotContain("Late words", lstKeys)

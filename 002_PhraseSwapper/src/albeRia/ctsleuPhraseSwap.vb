@@ -613,7 +613,7 @@ L1:
     ''' </summary>
     Private Function MsgBox(ByVal Prompt As Object, Optional ByVal Buttons As MsgBoxStyle = MsgBoxStyle.OkOnly, Optional ByVal Title As Object = Nothing) As MsgBoxResult
         If lblUpdateStatus IsNot Nothing AndAlso lblUpdateStatus.InvokeRequired Then
-            Return CType(lblUpdateStatus.Invoke(New Func(Of Object, MsgBoxStyle, Object, MsgBoxResult)(AddressOf Interaction.MsgBox), Prompt, Buttons, Title), MsgBoxResult)
+            Return CType(lblUpdateStatus.Invoke(New Func(Of MsgBoxResult)(Function() Interaction.MsgBox(Prompt, Buttons, Title))), MsgBoxResult)
         End If
         Return Interaction.MsgBox(Prompt, Buttons, Title)
     End Function
