@@ -85,6 +85,23 @@ Namespace Microsoft.Office.Interop.Excel
         End Function
     End Module
 
+    ''' <summary>A collection read afresh, under the lock, each time it is counted or walked.</summary>
+    Public MustInherit Class Items(Of T)
+        Implements IEnumerable
+
+        Friend MustOverride Function All() As List(Of T)
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return Read(Function() All().Count)
+            End Get
+        End Property
+
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return Read(Function() All()).GetEnumerator()
+        End Function
+    End Class
+
     Public Class Application
         Private Shared _visible As Boolean
         Private Shared _screenUpdating As Boolean = True

@@ -6,19 +6,13 @@ Namespace Microsoft.Office.Interop.Excel
 
     ''' <summary>A collection that ClosedXML cannot fill: it counts and yields nothing.</summary>
     Public MustInherit Class NoItems
-        Implements IEnumerable
+        Inherits Items(Of Object)
 
         Friend Sub New()
         End Sub
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return 0
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return Enumerable.Empty(Of Object)().GetEnumerator()
+        Friend Overrides Function All() As List(Of Object)
+            Return New List(Of Object)
         End Function
     End Class
 

@@ -6,7 +6,7 @@ Namespace Microsoft.Office.Interop.Excel
 
     ''' <summary>The notes of a sheet, row by row.</summary>
     Public Class Comments
-        Implements IEnumerable
+        Inherits Items(Of Comment)
 
         Private ReadOnly Sheet As Worksheet
 
@@ -14,19 +14,9 @@ Namespace Microsoft.Office.Interop.Excel
             Me.Sheet = sheet
         End Sub
 
-        Private Function All() As List(Of Comment)
+        Friend Overrides Function All() As List(Of Comment)
             Return Sheet.XL.CellsUsed(XLCellsUsedOptions.Comments, Function(c) c.HasComment).
                 Select(Function(c) New Comment(Sheet, c.Address.RowNumber, c.Address.ColumnNumber)).ToList()
-        End Function
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return Read(Function() All().Count)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return Read(Function() All()).GetEnumerator()
         End Function
     End Class
 

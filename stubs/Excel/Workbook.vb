@@ -153,7 +153,7 @@ Namespace Microsoft.Office.Interop.Excel
 
     ''' <summary>The worksheets of a workbook in tab order, or its chart sheets (none here).</summary>
     Public Class Sheets
-        Implements IEnumerable
+        Inherits Items(Of Object)
 
         Private ReadOnly Book As Workbook
         Private ReadOnly ChartSheets As Boolean
@@ -162,16 +162,10 @@ Namespace Microsoft.Office.Interop.Excel
             Me.Book = book : Me.ChartSheets = chartSheets
         End Sub
 
-        Private Function All() As List(Of Object)
+        Friend Overrides Function All() As List(Of Object)
             If ChartSheets Then Return New List(Of Object)
             Return Book.XL.Worksheets.OrderBy(Function(s) s.Position).Select(Function(s) CObj(Book.Wrap(s))).ToList()
         End Function
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return Read(Function() All().Count)
-            End Get
-        End Property
 
         ''' <summary>By position (1-based) or by sheet name, ignoring case.</summary>
         Default Public ReadOnly Property Item(Index As Object) As Object
@@ -218,10 +212,6 @@ Namespace Microsoft.Office.Interop.Excel
                 Raise(Sub(app) app.OnWorkbookNewSheet(Book, sheet))
             Next
             Return added.Last()
-        End Function
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return Read(Function() All()).GetEnumerator()
         End Function
     End Class
 
@@ -453,7 +443,7 @@ Namespace Microsoft.Office.Interop.Excel
 
     ''' <summary>The defined names of a workbook: its own, then each sheet's (named "Sheet1!Name").</summary>
     Public Class Names
-        Implements IEnumerable
+        Inherits Items(Of Name)
 
         Private ReadOnly Book As Workbook
 
@@ -461,7 +451,7 @@ Namespace Microsoft.Office.Interop.Excel
             Me.Book = book
         End Sub
 
-        Private Function All() As List(Of Name)
+        Friend Overrides Function All() As List(Of Name)
             Dim list = Book.XL.DefinedNames.Select(Function(n) New Name(Book, n, Nothing)).ToList()
             For Each sheet In Book.XL.Worksheets
                 list.AddRange(sheet.DefinedNames.Select(Function(n) New Name(Book, n, sheet)))
@@ -472,12 +462,6 @@ Namespace Microsoft.Office.Interop.Excel
         Friend Function Find(text As String) As Name
             Return Read(Function() All().FirstOrDefault(Function(n) String.Equals(n.Name, text, StringComparison.OrdinalIgnoreCase)))
         End Function
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return Read(Function() All().Count)
-            End Get
-        End Property
 
         ''' <summary>
         ''' Defines a workbook name ("Sheet1!Name": a sheet's name), or gives an existing one (same
@@ -508,10 +492,6 @@ Namespace Microsoft.Office.Interop.Excel
                            result = New Global.Microsoft.Office.Interop.Excel.Name(Book, known, scope)
                        End Sub)
             Return result
-        End Function
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return Read(Function() All()).GetEnumerator()
         End Function
     End Class
 
