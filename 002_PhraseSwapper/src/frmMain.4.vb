@@ -11,9 +11,10 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Runs before a workbook closes or is saved under a new name. Picks are dropped only for the
-    ''' library or target whose full path matches the workbook raising the event.
+    ''' library or target whose full path matches the workbook raising the event. Only a close of
+    ''' the last workbook purges the Excel references; after a SaveAs the workbook stays open.
     ''' </summary>
-    Private Sub ManagePicksFromAppEvent(ByVal wb As excel.Workbook)
+    Private Sub ManagePicksFromAppEvent(ByVal wb As excel.Workbook, Optional ByVal boolClosing As Boolean = True)
         Try
             UpdateSelectBoxes(wb)
             If Not wbkTarget Is Nothing Then
@@ -23,7 +24,7 @@ Partial Public Class frmMain
                 If (wbkLibrary.FullName = wb.FullName) Then ClearLibraryPicks()
             End If
             'If Excel Application now has zero workbooks remaining, purge all retained data.
-            If (meltemexApp.Workbooks.Count < 2) Then
+            If boolClosing AndAlso (meltemexApp.Workbooks.Count < 2) Then
                 ' Setting this makes the next file drop on either text box call GetExcelApp again
                 ' instead of reusing this application.
                 boolRenewExcel = True
@@ -61,7 +62,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub meltemexApp_WorkbookBeforeSave(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook, ByVal SaveAsUI As Boolean, ByRef Cancel As Boolean) Handles meltemexApp.WorkbookBeforeSave
         'a Save includes a SaveAs; ignore it
-        If SaveAsUI Then ManagePicksFromAppEvent(Wb)
+        If SaveAsUI Then ManagePicksFromAppEvent(Wb, False)
     End Sub
     Private Sub meltemexApp_WorkbookNewSheet(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook, ByVal Sh As Object) Handles meltemexApp.WorkbookNewSheet
         If Not wbkLibrary Is Nothing Then 'allows us to listen to events without worrying yet about our resource items
@@ -125,6 +126,7 @@ Partial Public Class frmMain
         Dim strWB As String
         On Error Resume Next
         strWB = lstOpenWbks.SelectedItems(0).ToString()
+        wbkLibrary = Nothing 'as for the target: a name that is no longer open leaves no library
 10:     Call GetExcelApp()
 20:     If meltemexApp Is Nothing Then Exit Sub 'Execution halt likely without DoEvents
 30:     wbkLibrary = meltemexApp.Workbooks(lstOpenWbks.SelectedItem.ToString)

@@ -342,6 +342,7 @@ L1:
         frmOptions.oPhraseSwap = Me.oPhrase
         frmOptions.Refresh()
         frmOptions.ShowDialog()
+        frmOptions.Dispose()
         ' The dialog changed oPhrase only; the recent-file counts reach the menus here.
         ListExcelItems = oPhrase.ListExcelItems
         ListTargetItems = oPhrase.ListTargetItems
@@ -353,6 +354,7 @@ L1:
         PsSplash.ControlBox = True
         PsSplash.Refresh()
         PsSplash.ShowDialog()
+        PsSplash.Dispose()
     End Sub
 
     Private Sub ShowRegister()
@@ -360,6 +362,7 @@ L1:
         fmReg.ControlBox = True
         fmReg.Refresh()
         fmReg.ShowDialog()
+        fmReg.Dispose()
         ' The edition is re-checked after the registration dialog closes.
         EditionCheck()
     End Sub
@@ -451,7 +454,7 @@ L1:
                         intOffsetHeader = 0
                     End If
                     ' The array is sized to the cell count so that every header fits. Duplicate
-                    ' header text is stored only once.
+                    ' header text is stored only once, and the unused slots are cut off after.
                     Array.Resize(strKeyCols, LibraryRange.Cells.Count)
                     For Each rngTemp As Microsoft.Office.Interop.Excel.Range In LibraryRange.Cells
                         Dim rngCel As Microsoft.Office.Interop.Excel.Range = rngTemp.Offset(intOffsetHeader, 0).Cells(1, 1)   'Grab the top, first cell in range passed
@@ -460,6 +463,7 @@ L1:
                             intCount += 1
                         End If
                     Next
+                    Array.Resize(strKeyCols, intCount)
                     Me.cbKeyPhraseCol.Items.AddRange(strKeyCols)
                     Me.cbReplaceCol.Items.AddRange(strKeyCols)
                     If strKeyCols.Length >= 1 Then
@@ -493,7 +497,7 @@ L1:
     ''' </summary>
     Private Sub tbxKeyPhraseCol_TextChanged(sender As Object, e As EventArgs) Handles tbxKeyPhraseCol.TextChanged
         If IsNumeric(tbxKeyPhraseCol.Text) Then
-            Dim intVal As Integer = Convert.ToInt32(tbxKeyPhraseCol.Text)
+            Dim intVal As Integer = CInt(tbxKeyPhraseCol.Text)
             oPhrase.SourceColumn = intVal
         Else
             tbxKeyPhraseCol.Text = oPhrase.SourceColumn.ToString
@@ -502,7 +506,7 @@ L1:
 
     Private Sub tbxReplaceCol_TextChanged(sender As Object, e As EventArgs) Handles tbxReplaceCol.TextChanged
         If IsNumeric(tbxReplaceCol.Text) Then
-            Dim intVal As Integer = Convert.ToInt32(tbxReplaceCol.Text)
+            Dim intVal As Integer = CInt(tbxReplaceCol.Text)
             oPhrase.ResultColumn = intVal
         Else
             tbxReplaceCol.Text = oPhrase.ResultColumn.ToString

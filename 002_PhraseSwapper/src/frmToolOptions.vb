@@ -85,16 +85,15 @@ Public Class frmToolOptions
     End Sub
 
     Private Sub UpdatePrefs(Optional boolDoPreferences As Boolean = True)
-        ' Convert.ToInt16 throws on empty or non-numeric text and on values above 32767. Fields
-        ' assigned before the failing box have already reached oPhrase, and the caller's Close is
-        ' then never reached.
-        oPhrase.ListExcelItems = Convert.ToInt16(txtNumRecent.Text)
-        oPhrase.ListLibraryItems = Convert.ToInt16(txtNumLibrary.Text)
-        oPhrase.ListTargetItems = Convert.ToInt16(txtNumTarget.Text)
+        ' A box that holds no number gives -1, which each of these properties ignores, so that
+        ' option keeps its value and the other boxes still apply.
+        oPhrase.ListExcelItems = If(IsNumeric(txtNumRecent.Text), CInt(txtNumRecent.Text), -1)
+        oPhrase.ListLibraryItems = If(IsNumeric(txtNumLibrary.Text), CInt(txtNumLibrary.Text), -1)
+        oPhrase.ListTargetItems = If(IsNumeric(txtNumTarget.Text), CInt(txtNumTarget.Text), -1)
         oPhrase.UsePlainWindows = cbxVanillaForms.Checked
 
-        oPhrase.MinPhraseLength = Convert.ToInt16(txtMinPhraseLen.Text)
-        oPhrase.MaxPhraseLength = Convert.ToInt16(txtMaxPhraseLen.Text)
+        oPhrase.MinPhraseLength = If(IsNumeric(txtMinPhraseLen.Text), CInt(txtMinPhraseLen.Text), -1)
+        oPhrase.MaxPhraseLength = If(IsNumeric(txtMaxPhraseLen.Text), CInt(txtMaxPhraseLen.Text), -1)
         oPhrase.IgnoreFilePaths = cbxIgnoreFileNames.Checked
         oPhrase.IgnoreURLs = cbxIgnoreURL.Checked
         Dim aryExcludes As String() = Nothing

@@ -101,6 +101,17 @@ Public Class OptionsAndRecentTests
     End Sub
 
     <Fact>
+    Public Sub ABoxLeftWithoutANumberKeepsItsOptionAndOKAppliesTheOthers()
+        Dim frm As frmMain = StartForm()
+        RunOptions(frm, Sub(d)
+                            d.txtNumRecent.Text = "" : d.txtNumTarget.Text = "some" : d.txtNumLibrary.Text = "2"
+                        End Sub)
+        Assert.Equal({4, 4, 2}, Counts(frm))
+        Assert.Empty(Application.OpenForms.OfType(Of frmToolOptions))
+        EndForm(frm)
+    End Sub
+
+    <Fact>
     Public Sub ResetLinksAskFirstThenReloadOnlyTheirPartFromTheDefaultsOrMyPreferences()
         Settings.Default.opt_MinPhraseLength = 5
         Settings.Default.opt_SwapFormulaExclusion.Remove(Fn_001)

@@ -226,6 +226,31 @@ Public Class PickingAndFormTests
     End Sub
 
     <Fact>
+    Public Sub TheHeadingPickersListEachHeadingOnceAndTheColumnBoxesTakeAnyNumber()
+        Dim frm As frmMain = StartForm()
+        frm.OpenTheFile(MakeBook("headings.xlsx", Sub(wb)
+                                                      wb.AddWorksheet("Pairs").Cell("B2").InsertData({New Object() {"Key", "Key", "German"},
+                                                                                                      New Object() {"Total", "Summe", "Gesamt"}})
+                                                      wb.DefinedNames.Add("Terms", "Pairs!$B$3:$D$3")
+                                                  End Sub))
+        frm.lstOpenWbks.SelectedItem = "headings.xlsx"
+        Fire(frm.lstOpenWbks, "Click")
+        frm.btnLibrary.PerformClick()
+        Pump()
+        frm.cbRange.SelectedItem = "Terms"
+        frm.cbxHasHeaders.Checked = True
+        Assert.Equal({"Key", "German"}, Items(frm.cbKeyPhraseCol.Items))
+        Assert.Equal("German", frm.cbReplaceCol.Text)
+
+        ' IsNumeric lets a decimal or a grouped number through to the conversion.
+        frm.cbxHasHeaders.Checked = False
+        frm.tbxKeyPhraseCol.Text = "1.5"
+        frm.tbxReplaceCol.Text = "1,000"
+        Assert.Equal({"1.5", "1,000"}, {frm.tbxKeyPhraseCol.Text, frm.tbxReplaceCol.Text})
+        EndForm(frm)
+    End Sub
+
+    <Fact>
     Public Sub FactoryResetsPutBackThePlacesAndThenTheSwapColumns()
         ' Saved choices unlike the factory ones.
         Dim oSaved As PhraseSwapper.My.MySettings = PhraseSwapper.My.MySettings.Default
