@@ -149,10 +149,11 @@ Friend Class _PhraseLibrary
     End Sub 'Library is This Workbook
 
     Friend Sub SetColumnCountTo(ByVal intColumnCount As Integer)
-        ' Needs rngLibrary already set. The range is rebuilt from its top-left cell, the name is
-        ' redefined to it, and the name is read back so rngLibrary matches the workbook's
+        ' Needs rngLibrary already set. The range is rebuilt from its top-left cell with the same
+        ' rows, up to the 0-based column intColumnCount (the caller's result position), the name
+        ' is redefined to it, and the name is read back so rngLibrary matches the workbook's
         ' definition.
-        rngLibrary = rngLibrary.Worksheet.Range(rngLibrary.Cells(1, 1), rngLibrary.Cells(1, 1).Offset(rngLibrary.Rows.Count, intColumnCount))
+        rngLibrary = rngLibrary.Worksheet.Range(rngLibrary.Cells(1, 1), rngLibrary.Cells(1, 1).Offset(rngLibrary.Rows.Count - 1, intColumnCount))
         wbkLibrary.Names.Add(strLibraryName, "='" & rngLibrary.Worksheet.Name & "'!" & rngLibrary.Address(ReferenceStyle:=Excel.XlReferenceStyle.xlA1))
         rngLibrary = GetNameRange(wbkLibrary, strLibraryName)
 
@@ -187,10 +188,9 @@ Friend Class _PhraseLibrary
         rngLibrary = Nothing
         'does this workbook contain an existing library
         If Not wbkLibrary Is Nothing Then
-            ' The held workbook is kept only when strLibrary has at most one character and matches
-            ' the workbook name. Any other value, including an empty string against a named
-            ' workbook, releases it so it is looked up again.
-            If strLibrary.Length > 1 OrElse String.Compare(strLibrary, wbkLibrary.Name.ToString, StringComparison.CurrentCultureIgnoreCase) <> 0 Then
+            ' The held workbook is kept when strLibrary is empty or matches the workbook name. Any
+            ' other name releases it so that workbook is looked up instead.
+            If strLibrary.Length > 0 AndAlso String.Compare(strLibrary, wbkLibrary.Name.ToString, StringComparison.CurrentCultureIgnoreCase) <> 0 Then
                 wbkLibrary = Nothing
             End If
         End If
@@ -233,11 +233,11 @@ Friend Class _PhraseLibrary
                         intLibraryCount += 1
                     Loop
 
-                    If intLibraryCount > 9 Then
+                    If Not rngLibrary Is Nothing Then
                         strLibraryName = strDefaultLibraryDestName
                         rngLibrary = meltemexCopyright.GetNameRange(wbkLibrary, strLibraryName)
 
-                    End If 'LibraryCount > 9
+                    End If 'every suffix taken
 
                     Try
                         If strLibrarySheet.Length < 1 Then
@@ -429,7 +429,7 @@ err_trap:
         Next
 
         PublishPhraseListArray = rngCell.Worksheet.Range(rngCell.Address.ToString & ":" & _
-        rngCell.Offset(UBound(varList, 1), UBound(varList, 2)).Address.ToString)
+        rngCell.Offset(intColumnLimit, UBound(varList, 2)).Address.ToString)
 
 exit_function:
         On Error Resume Next
@@ -446,10 +446,10 @@ err_trap:
     End Function
 
     ''' <summary>
-    ''' Cancel is passed ByVal, so the close always goes ahead. Both references are dropped so later
+    ''' Cancel is left as it is, so the close goes ahead. Both references are dropped so later
     ''' calls do not reach a closed workbook.
     ''' </summary>
-    Private Sub wbkLibrary_BeforeClose(ByVal Cancel As Boolean)
+    Private Sub wbkLibrary_BeforeClose(ByRef Cancel As Boolean) Handles wbkLibrary.BeforeClose
         rngLibrary = Nothing
         wbkLibrary = Nothing
 
