@@ -559,7 +559,9 @@ JumpFail:
                     '
                     strChunk &= arrStrings(k)
                     If boolDoublesCheck Then
-                        If Len(arrStrings(k)) < 1 Then boolDoublesCheck = False
+                        ' Fully delimited, the empty piece of a doubled delimiter is even and
+                        ' skipped, so the next kept piece goes on with the chunk and clears the flag.
+                        If Len(arrStrings(k)) < 1 Or boolFullyDelimited Then boolDoublesCheck = False
                     End If
                     If k + 2 <= UBound(arrStrings) Then        ' if not the last element:s
                         ' An empty next piece means a doubled delimiter. One delimiter character
@@ -625,7 +627,7 @@ JumpFail:
                 intStartPos = InStr(intStartPos, strTarget, strDelimiter)
                 If intStartPos > 0 Then intStartPos = intStartPos + intDelimLen
             End If
-            While intStartPos < Len(strTarget) And intStartPos >= 1
+            While intStartPos <= Len(strTarget) And intStartPos >= 1
                 strChunk = ""
                 boolDoublesCheck = False
                 If Not boolDoublesAsChar Then
@@ -654,7 +656,8 @@ JumpFail:
                                     intDelimPos = intDelimPos + 2
                                     intDelimPos = InStr(intDelimPos, strTarget, strDelimiter)
                                     strCheck = Mid(strTarget, intDelimPos + 1, 1)
-                                    boolIsDoubleDelim = strCheck = strDelimiter
+                                    ' InStr gives 0 when no delimiter is left; Mid then reads the first character.
+                                    boolIsDoubleDelim = intDelimPos > 0 AndAlso strCheck = strDelimiter
                                 End While
                             End If
                         End If
@@ -682,7 +685,8 @@ JumpFail:
                 Else    '   if not fully checked delimiters
                     intStartPos = intDelimPos + intDelimLen
                     If boolFullyDelimited Then
-                        intStartPos = InStr(intStartPos, strTarget, strDelimiter) + intDelimLen
+                        intStartPos = InStr(intStartPos, strTarget, strDelimiter)
+                        If intStartPos > 0 Then intStartPos = intStartPos + intDelimLen
                     End If
                 End If
                 If Not boolFullyDelimited Then

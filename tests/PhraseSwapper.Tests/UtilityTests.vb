@@ -1,0 +1,64 @@
+Imports System.Threading.Tasks
+Imports ClosedXML.Excel
+Imports PhraseSwapper
+Imports PhraseSwapper.albeRia
+Imports PhraseSwapper.My.Resources
+Imports Excel = Microsoft.Office.Interop.Excel
+
+' The shared helpers: array merging and de-duplication, list loading, text parsing and the
+' workbook and region look-ups.
+Public Class UtilityTests
+
+    Private ReadOnly oUtility As New meltemexUtility()
+
+    ''' <summary>A two-dimensional array as its sizes followed by its cells, row by row.</summary>
+    Private Shared Function Shape(ByVal arr(,) As String) As String()
+        Return {arr.GetLength(0).ToString, arr.GetLength(1).ToString}.Concat(arr.Cast(Of String)).ToArray
+    End Function
+
+    <Fact>
+    Public Sub ParsingKeepsALastFieldOfOneCharacter()
+        Assert.Equal({"ab", "c"}, meltemexCopyright.ParseMe("ab,c", ",", False))
+    End Sub
+
+    <Fact>
+    Public Sub ParsingDoubledDelimitersEndsOnTextThatStartsWithTheDelimiterAndEndsDoubled()
+        Dim tskParse As Task(Of String()) = Task.Run(Function() meltemexCopyright.ParseMe(",a,b,,", ",", True))
+        Assert.True(tskParse.Wait(5000), "ParseMe did not return")
+        Assert.Equal("b,,", tskParse.Result.Last)
+    End Sub
+
+    <Fact>
+    Public Sub ParsingFullyDelimitedTextSkipsTextAfterAnEmptyPair()
+        Assert.Equal({"a"}, meltemexCopyright.ParseMe("'a' '' x", "'", False, True))
+    End Sub
+
+    <Fact>
+    Public Sub AcquireTakesTheLiteralsOfAFormulaWithDoubledQuotes()
+        Dim strPath As String = MakeBook("utility-quotes.xlsx", Sub(wb)
+                                                                    Dim ws As IXLWorksheet = wb.AddWorksheet("Prices")
+                                                                    ws.Cell("A2").Value = 5
+                                                                    ws.Cell("B1").FormulaA1 = "IF(A2>0,""Say """"hi"""" now"",""Sold out"")"
+                                                                End Sub)
+        Dim frm As frmMain = StartForm()
+        frm.OpenTheFile(strPath)
+        frm.lstOpenWbks.SelectedItem = IO.Path.GetFileName(strPath)
+        Fire(frm.lstOpenWbks, "Click")
+        frm.btnTarget.PerformClick()
+        Pump()
+
+        frm.btnAcquire.PerformClick()
+        WaitForRun(frm)
+
+        Dim lstKeys As New List(Of String)
+        Dim rngCell As Excel.Range = OpenBook(frm.txtPhraseRepos.Text).Worksheets(PsMessages.lbl_044).Range("B3")
+        Do While rngCell.Value IsNot Nothing
+            lstKeys.Add(rngCell.Value.ToString)
+            rngCell = rngCell.Offset(1, 0)
+        Loop
+        Assert.Contains("Say ""hi"" now", lstKeys)
+        Assert.Contains("Sold out", lstKeys)
+        EndForm(frm)
+    End Sub
+
+End Class
