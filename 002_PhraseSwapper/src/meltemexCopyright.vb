@@ -260,8 +260,8 @@ JumpFailedCall:
                                               Optional boolNoFormulasAllowed As Boolean = True, _
                                               Optional intMaxNoBlankInRegion As Integer = 1) As Boolean
         ' Returns True when the rectangle from curCell to the offset corner is nearly all blank,
-        ' or holds at most intMaxNoBlankInRegion constants. A corner outside the sheet, or any
-        ' Excel error, gives False.
+        ' or holds at most intMaxNoBlankInRegion constants or, with boolNoFormulasAllowed, at most
+        ' that many formulas. A corner outside the sheet, or any other Excel error, gives False.
         Dim intBlanksInGrp As Integer = 0
         Dim intFormulasInGrp As Integer = 0
         Dim intBoxCells As Integer = 0
@@ -326,6 +326,7 @@ JumpFailedCall:
                                 Catch ex As Exception
                                     '   Fail silently
                                 End Try
+                                If oRange IsNot Nothing Then boolReturn = (intBoxCells <= intMaxNoBlankInRegion)
                             End If
                         End If          '   if no formulas allowed
                     End If
@@ -912,6 +913,7 @@ JumpFail:
         Dim strOpenName As String = ""
 
         On Error GoTo JumpFail
+        boolWasEventsEnabled = meltemexXLApp.EnableEvents
         If Len(strFullName) > 0 Then
             strOpenName = strFullName.Substring(intOpenNamePos + 1)
             '
@@ -972,9 +974,8 @@ JumpFail:
 JumpCalc:
         On Error Resume Next
         oWBFound = Nothing
-        ' Every exit writes EnableEvents back. The saved flag starts True and is only read on the
-        ' open branch, so finding an open workbook or failing early turns events on, even after
-        ' PrepRunLong switched them off.
+        ' Every exit writes back the EnableEvents read on entry, so events PrepRunLong switched
+        ' off stay off.
         meltemexXLApp.EnableEvents = boolWasEventsEnabled
 
 

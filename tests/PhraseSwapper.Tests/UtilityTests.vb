@@ -61,4 +61,32 @@ Public Class UtilityTests
         EndForm(frm)
     End Sub
 
+    <Fact>
+    Public Sub FindingAnOpenWorkbookLeavesEventsOffDuringARun()
+        Dim strPath As String = MakeBook("utility-events.xlsx", Sub(wb) wb.AddWorksheet("Prices"))
+        Dim app As New Excel.Application()
+        app.Workbooks.Open(strPath)
+        meltemexCopyright.PrepRunLong(app)
+        Try
+            Assert.NotNull(meltemexCopyright.GetWorkbookRef(app, "", "utility-events.xlsx", False))
+            Assert.False(app.EnableEvents)
+        Finally
+            meltemexCopyright.StopRunLong(app)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ARegionOfValuesWithoutFormulasGivesAContiguousRange()
+        Dim strPath As String = MakeBook("utility-region.xlsx", Sub(wb)
+                                                                    Dim ws As IXLWorksheet = wb.AddWorksheet("Prices")
+                                                                    For intRow As Integer = 1 To 4
+                                                                        For intCol As Integer = 1 To 4
+                                                                            If intRow <> 2 OrElse intCol <> 2 Then ws.Cell(intRow, intCol).Value = "Item " & intRow & intCol
+                                                                        Next
+                                                                    Next
+                                                                End Sub)
+        Dim wbk As Excel.Workbook = New Excel.Application().Workbooks.Open(strPath)
+        Assert.NotNull(meltemexCopyright.GetContiguousRange(wbk.Worksheets("Prices").Range("A1"), 3, 3))
+    End Sub
+
 End Class
