@@ -17,6 +17,47 @@ Public Class UtilityTests
     End Function
 
     <Fact>
+    Public Sub MergingRecordsAppendsTheShorterArraysRecordsAfterTheLongerOnes()
+        Dim strMerged(,) As String = oUtility.MergeArr({{"Unit price", "Prix unitaire"}}, {{"In stock", "En stock"}, {"Sold out", "Épuisé"}})
+        Assert.Equal(Shape({{"In stock", "En stock"}, {"Sold out", "Épuisé"}, {"Unit price", "Prix unitaire"}}), Shape(strMerged))
+    End Sub
+
+    <Fact>
+    Public Sub MergingFieldSetsAppendsTheShorterArraysRecordsAfterTheLongerOnes()
+        Dim strMerged(,) As String = oUtility.MergeArr({{"Unit price"}, {"Prix unitaire"}}, {{"In stock", "Sold out"}, {"En stock", "Épuisé"}}, False, 1)
+        Assert.Equal(Shape({{"In stock", "Sold out", "Unit price"}, {"En stock", "Épuisé", "Prix unitaire"}}), Shape(strMerged))
+    End Sub
+
+    <Fact>
+    Public Sub DeDuplicatingRecordsDropsOneWhoseKeyIsNothing()
+        Dim strUnique(,) As String = oUtility.MakeArrUnique({{"Unit price", "Prix unitaire"}, {Nothing, "x"}, {"In stock", "En stock"}, {"Unit price", "Prix unitaire"}})
+        Assert.Equal(Shape({{"Unit price", "Prix unitaire"}, {"In stock", "En stock"}}), Shape(strUnique))
+    End Sub
+
+    <Fact>
+    Public Sub DeDuplicatingFieldSetsDropsOneWhoseKeyIsNothing()
+        Dim strUnique(,) As String = oUtility.MakeArrUnique({{"Unit price", Nothing, "In stock", "Unit price"}, {"Prix unitaire", "x", "En stock", "Prix unitaire"}}, 1)
+        Assert.Equal(Shape({{"Unit price", "In stock"}, {"Prix unitaire", "En stock"}}), Shape(strUnique))
+    End Sub
+
+    <Fact>
+    Public Sub AListBoxListsEveryItemAfterAnEmptyEntry()
+        Using lst As New ListBox()
+            oUtility.LoadListBox(lst, {"SUM", "", "AVERAGE", "COUNT"}, "")
+            Assert.Equal({"AVERAGE", "COUNT", "SUM"}, Items(lst.Items))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AComboBoxListsEveryItemAfterTheFirstPick()
+        Using cbo As New ComboBox()
+            oUtility.LoadComboBox(cbo, {"Prices", PsMessages.Sel_002, "Stock"}, PsMessages.Sel_002)
+            Assert.Equal({PsMessages.Sel_002, "Prices", "Stock"}, Items(cbo.Items))
+            Assert.Equal(0, cbo.SelectedIndex)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ParsingKeepsALastFieldOfOneCharacter()
         Assert.Equal({"ab", "c"}, meltemexCopyright.ParseMe("ab,c", ",", False))
     End Sub

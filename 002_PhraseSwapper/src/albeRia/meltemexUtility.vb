@@ -123,7 +123,7 @@ Select Case iVariableDimension
  For intCounta = 0 To arrTarget.GetUpperBound(iVariableDimension)
 intCounterb = 0
 intComboCt = 0
-strLookFor = arrTarget(intCounta,intPrincipalKey).ToString()
+strLookFor = If(arrTarget(intCounta,intPrincipalKey), "")
 ' strCompare holds the key of each kept record at the same index as its row in strResult, so a hit
 ' here points at the earlier record to compare against.
 intCounterb = System.Array.IndexOf(strCompare,strLookFor,intCounterb)
@@ -186,7 +186,7 @@ intCounter = 0 'resize the function output before exiting on completion
  For intCounta = 0 To arrTarget.GetUpperBound(iVariableDimension)
 intCounterb = 0
 intComboCt = 0
-strLookFor = arrTarget(intPrincipalKey,intCounta).ToString()
+strLookFor = If(arrTarget(intPrincipalKey,intCounta), "")
 intCounterb = System.Array.IndexOf(strCompare,strLookFor,intCounterb)
 boolPresent = strLookFor.Length > 0 'only care if term sought has contents
 'set up for discovery of a similar contents array
@@ -236,7 +236,7 @@ Return strResult
 End Function
 
 Public Function MergeArr(ByVal intMergeTo(,) As String, ByVal intMergeFrom(,) As String, Optional ByVal boolUnique As Boolean = False,  Optional ByVal iVariableDimension As Integer = 0, Optional ByVal intPrincipalKey As Integer = 0) As String(,)
-Dim intCounta As Integer, intCounterb As Integer, intResultUB As Integer
+Dim intCounta As Integer, intCounterb As Integer, intResultUB As Integer, intRowAfter As Integer, intColAfter As Integer
 Dim strWorking(,) As String = Nothing, strFrom(,) As String = Nothing
 Dim strTo(,) As String = Nothing, strR() As String = Nothing
 'Merges arrays: both are two demensional: so how many manifests may change
@@ -262,13 +262,18 @@ Else
  If intCounterb >= 0 Then
   Select Case iVariableDimension
   Case Is = 0 'add a manifest
-  ReDim Preserve strWorking(intCounterb,strWorking.GetLength(intResultUB))
+  ' ReDim Preserve can only change the last dimension, so the base records are copied into a new array.
+  ReDim strWorking(intCounterb,strTo.GetUpperBound(intResultUB))
+  System.Array.Copy(strTo,strWorking,strTo.Length)
+  intRowAfter = strTo.GetLength(0)
   Case Else
-  ReDim Preserve strWorking(strWorking.GetLength(intResultUB),intCounterb) 'add a set of fields
+  ReDim Preserve strWorking(strWorking.GetUpperBound(intResultUB),intCounterb) 'add a set of fields
+  intColAfter = strTo.GetLength(1)
   End Select
+ ' The other array's records go after the base records.
  For intCounta = 0 To strFrom.GetUpperBound(0)
   For intCounterb = 0 To strFrom.GetUpperBound(1)
-  strWorking(intCounta,intCounterb) = strFrom(intCounta,intCounterb)
+  strWorking(intRowAfter + intCounta,intColAfter + intCounterb) = strFrom(intCounta,intCounterb)
   Next intCounterb
  Next intCounta
 'copy the array:  for multi-dimensions, assign the value
@@ -420,7 +425,7 @@ For iCounter As Integer = LBound(varItems) To UBound(varItems)
      If (Not Len(strFirstPick) <= 2) AndAlso varItems(iCounter) = strFirstPick Then
     FirstPickPresent = True
    Else
-    lstTarget.Items.Insert(iCounter, varItems(iCounter))
+    lstTarget.Items.Add(varItems(iCounter))
    End If
   End If
 Next iCounter
@@ -460,7 +465,7 @@ For iCounter As Integer = LBound(varItems) To UBound(varItems)
      If (Not Len(strFirstPick) <= 2) AndAlso varItems(iCounter) = strFirstPick Then
     FirstPickPresent = True
    Else
-    cboTarget.Items.Insert(iCounter, varItems(iCounter))
+    cboTarget.Items.Add(varItems(iCounter))
    End If
   End If
 Next iCounter
