@@ -87,8 +87,8 @@ ErrorHandler:
     End Function
 
     ''' <summary>
-    ''' Returns True only for caption and text controls; list controls and other types are left
-    ''' unchanged and give False.
+    ''' Returns True only for caption and text controls that took the new text; list controls and
+    ''' other types are left unchanged and give False.
     ''' </summary>
     Friend Function SwapThisObject(ByRef oTarget As OLEObject, ByVal strReplace As String) As Boolean
         On Error Resume Next
@@ -110,6 +110,8 @@ ErrorHandler:
                 oTarget.Object.Text = strReplace
                 bResult = True
         End Select
+        ' Under Resume Next a rejected assignment only sets Err; the swap did not happen.
+        If Err.Number <> 0 Then bResult = False
 
 TidyUpAndExit:
         On Error Resume Next
