@@ -260,8 +260,8 @@ JumpFailedCall:
                                               Optional boolNoFormulasAllowed As Boolean = True, _
                                               Optional intMaxNoBlankInRegion As Integer = 1) As Boolean
         ' Returns True when the rectangle from curCell to the offset corner is nearly all blank,
-        ' or holds at most intMaxNoBlankInRegion constants. A corner outside the sheet, or any
-        ' Excel error, gives False.
+        ' or holds at most intMaxNoBlankInRegion constants or, with boolNoFormulasAllowed, at most
+        ' that many formulas. A corner outside the sheet, or any other Excel error, gives False.
         Dim intBlanksInGrp As Integer = 0
         Dim intFormulasInGrp As Integer = 0
         Dim intBoxCells As Integer = 0
@@ -326,6 +326,7 @@ JumpFailedCall:
                                 Catch ex As Exception
                                     '   Fail silently
                                 End Try
+                                If oRange IsNot Nothing Then boolReturn = (intBoxCells <= intMaxNoBlankInRegion)
                             End If
                         End If          '   if no formulas allowed
                     End If
@@ -559,7 +560,9 @@ JumpFail:
                     '
                     strChunk &= arrStrings(k)
                     If boolDoublesCheck Then
-                        If Len(arrStrings(k)) < 1 Then boolDoublesCheck = False
+                        ' Fully delimited, the empty piece of a doubled delimiter is even and
+                        ' skipped, so the next kept piece goes on with the chunk and clears the flag.
+                        If Len(arrStrings(k)) < 1 Or boolFullyDelimited Then boolDoublesCheck = False
                     End If
                     If k + 2 <= UBound(arrStrings) Then        ' if not the last element:s
                         ' An empty next piece means a doubled delimiter. One delimiter character
@@ -625,7 +628,7 @@ JumpFail:
                 intStartPos = InStr(intStartPos, strTarget, strDelimiter)
                 If intStartPos > 0 Then intStartPos = intStartPos + intDelimLen
             End If
-            While intStartPos < Len(strTarget) And intStartPos >= 1
+            While intStartPos <= Len(strTarget) And intStartPos >= 1
                 strChunk = ""
                 boolDoublesCheck = False
                 If Not boolDoublesAsChar Then
@@ -654,7 +657,8 @@ JumpFail:
                                     intDelimPos = intDelimPos + 2
                                     intDelimPos = InStr(intDelimPos, strTarget, strDelimiter)
                                     strCheck = Mid(strTarget, intDelimPos + 1, 1)
-                                    boolIsDoubleDelim = strCheck = strDelimiter
+                                    ' InStr gives 0 when no delimiter is left; Mid then reads the first character.
+                                    boolIsDoubleDelim = intDelimPos > 0 AndAlso strCheck = strDelimiter
                                 End While
                             End If
                         End If
@@ -682,7 +686,8 @@ JumpFail:
                 Else    '   if not fully checked delimiters
                     intStartPos = intDelimPos + intDelimLen
                     If boolFullyDelimited Then
-                        intStartPos = InStr(intStartPos, strTarget, strDelimiter) + intDelimLen
+                        intStartPos = InStr(intStartPos, strTarget, strDelimiter)
+                        If intStartPos > 0 Then intStartPos = intStartPos + intDelimLen
                     End If
                 End If
                 If Not boolFullyDelimited Then
@@ -908,6 +913,7 @@ JumpFail:
         Dim strOpenName As String = ""
 
         On Error GoTo JumpFail
+        boolWasEventsEnabled = meltemexXLApp.EnableEvents
         If Len(strFullName) > 0 Then
             strOpenName = strFullName.Substring(intOpenNamePos + 1)
             '
@@ -968,9 +974,8 @@ JumpFail:
 JumpCalc:
         On Error Resume Next
         oWBFound = Nothing
-        ' Every exit writes EnableEvents back. The saved flag starts True and is only read on the
-        ' open branch, so finding an open workbook or failing early turns events on, even after
-        ' PrepRunLong switched them off.
+        ' Every exit writes back the EnableEvents read on entry, so events PrepRunLong switched
+        ' off stay off.
         meltemexXLApp.EnableEvents = boolWasEventsEnabled
 
 
