@@ -16,7 +16,7 @@ Public Class frmToolOptions
     ''' Both flags are read from My.Settings once, when the form is built. A settings change made
     ''' while the form is open does not reach them.
     ''' </summary>
-    Private boolDoSkins As Boolean = My.Settings.opt_PlainWindows  ''Use translucent drawings
+    Private boolDoSkins As Boolean = Not My.Settings.opt_PlainWindows  ''Use translucent drawings
     Private boolNoFrames As Boolean = Not My.Settings.opt_PlainWindows ''These draw separate panels outside custom form
     Private clrTranslucent As Color = Color.Maroon
     Private clrMain As Color = Color.Gainsboro

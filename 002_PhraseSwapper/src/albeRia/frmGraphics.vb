@@ -15,8 +15,8 @@ Imports Excel = Microsoft.Office.Interop.Excel
 
 Namespace albeRia
     ''' <summary>
-    ''' Restyles a Form: removes its border on Load, paints the key colour plus a rounded fill, and
-    ''' moves the form while the mouse methods are fed its mouse events.
+    ''' Restyles a Form: removes its border on Load when told to hide the frame, paints the key
+    ''' colour plus a rounded fill, and moves the form while the mouse methods are fed its mouse events.
     ''' </summary>
     Friend Class frmGraphics 'OPTION: Required to add the form item into the class
 
@@ -201,9 +201,9 @@ Namespace albeRia
         ''' <remarks></remarks>
         Private Sub _HandleLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles oFrm.Load
 
-            ' Border removal depends on boolDoSkins alone; boolNoFrame is not read here. It runs
+            ' The border is removed exactly when boolNoFrame (the hide-frame flag) is True. It runs
             ' on Load, so the helper must be constructed before the form is first shown.
-            If boolDoSkins Or boolDoSkins Then oFrm.FormBorderStyle = Windows.Forms.FormBorderStyle.None
+            If boolNoFrame Then oFrm.FormBorderStyle = Windows.Forms.FormBorderStyle.None
 
         End Sub
         ''' <summary>
@@ -426,8 +426,8 @@ Namespace albeRia
         'Route 3
         Public Sub New(ByVal frmTarget As Form)
 
-            ' Every default is kept: skins on, so the border is removed on Load, with corners 20,
-            ' 20, 10, 10.
+            ' Every default is kept: frame hidden, so the border is removed on Load, and skins on,
+            ' with corners 20, 20, 10, 10.
             oFrm = frmTarget
 
         End Sub
