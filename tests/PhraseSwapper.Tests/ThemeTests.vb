@@ -15,4 +15,16 @@ Public Class ThemeTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub MenuTextIsDrawnInAFiveLetterFontNameSetOnTheRenderer()
+        Dim oRenderer As New tsSleuthRenderer(True, True, Color.Maroon, Color.DimGray, Color.Black)
+        oRenderer.FontName = "Arial"
+        Dim strUsed As String = Nothing
+        AddHandler oRenderer.RenderItemText, Sub(s, e) strUsed = e.TextFont.OriginalFontName
+        Using bmp As New Bitmap(100, 20), g As Graphics = Graphics.FromImage(bmp), item As New ToolStripMenuItem("File")
+            oRenderer.DrawItemText(New ToolStripItemTextRenderEventArgs(g, item, item.Text, New Rectangle(0, 0, 100, 20), Color.Black, item.Font, TextFormatFlags.Default))
+        End Using
+        Assert.Equal("Arial", strUsed)
+    End Sub
+
 End Class

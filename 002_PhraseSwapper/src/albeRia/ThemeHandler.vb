@@ -128,11 +128,10 @@ Namespace albeRia
 
             End Get
             Set(ByVal value As String)
-                ' Names of five characters or fewer are ignored and the old name is kept: "Arial"
-                ' (5) is dropped and "Tahoma" (6) is taken. A Nothing value raises a
-                ' NullReferenceException at the length check. Whether the family is installed is
-                ' not checked.
-                If value.Length > 5 Then strFontName = value
+                ' Only an empty name is ignored and the old name kept: "Arial" (5) and "Tahoma" (6)
+                ' are both taken. A Nothing value raises a NullReferenceException at the length
+                ' check. Whether the family is installed is not checked.
+                If value.Length > 0 Then strFontName = value
 
             End Set
         End Property
