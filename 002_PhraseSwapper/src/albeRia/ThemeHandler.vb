@@ -220,6 +220,7 @@ Namespace albeRia
             ' Bold stays 9pt Bold in strFontName.
             e.TextFont = New Font(strFontName, e.TextFont.SizeInPoints, e.TextFont.Style)
             MyBase.OnRenderItemText(e)
+            e.TextFont.Dispose()
 
         End Sub
         Protected Overrides Sub OnRenderToolStripBackground(e As ToolStripRenderEventArgs)
@@ -300,6 +301,7 @@ Namespace albeRia
                         ' already there stays visible.
                         Dim brushClear As New SolidBrush(clrTranslucent)
                         gphBack.FillRectangle(brushClear, recBackgnd)
+                        brushClear.Dispose()
                     Else
                         ' Clear covers the whole clip area in the key colour before the path fill,
                         ' so the corners outside the rounded path keep this colour.
@@ -319,11 +321,14 @@ Namespace albeRia
                         gpBrush = New LinearGradientBrush(recBackgnd, clrMain, clrHighlight, LinearGradientMode.Vertical)
 
                         gphBack.FillPath(gpBrush, pth) 'background - if size-modified, work here
+                        gpBrush.Dispose()
                     Else
                         ' Plain clrMain fill; clrHighlight has no effect when skins are off.
                         Dim brushSimple As New SolidBrush(clrMain)
                         gphBack.FillPath(brushSimple, pth) 'background - if size-modified, work here
+                        brushSimple.Dispose()
                     End If
+                    pth.Dispose()
                     '---------------------------------------------------------------
 
                 End If
@@ -604,10 +609,13 @@ Namespace albeRia
                     gpBrush = New LinearGradientBrush(recGuage, clrMain, clrHighlight, LinearGradientMode.Vertical)
 
                     gpUs.FillPath(gpBrush, pth) 'background - if size-modified, work here
+                    gpBrush.Dispose()
                 Else
                     Dim brushSimple As New SolidBrush(clrMain)
                     gpUs.FillPath(brushSimple, pth) 'background - if size-modified, work here
+                    brushSimple.Dispose()
                 End If
+                pth.Dispose()
 
             End If
 
@@ -947,10 +955,13 @@ Namespace albeRia
                     gpBrush = New LinearGradientBrush(recGuage, clrMain, clrHighlight, LinearGradientMode.Vertical)
 
                     gpUs.FillPath(gpBrush, pth) 'background - if size-modified, work here
+                    gpBrush.Dispose()
                 Else
                     Dim brushSimple As New SolidBrush(clrMain)
                     gpUs.FillPath(brushSimple, pth) 'background - if size-modified, work here
+                    brushSimple.Dispose()
                 End If
+                pth.Dispose()
 
                 ' Draw the text onto the label using the text rendering.
                 TextRenderer.DrawText(gpUs, oLabel.Text, oLabel.Font, recGuage, oLabel.ForeColor, Color.Transparent, txtFmt)

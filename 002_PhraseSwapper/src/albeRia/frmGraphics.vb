@@ -286,11 +286,14 @@ Namespace albeRia
                         gpBrush = New LinearGradientBrush(recTarget, clrMain, clrHighlight, LinearGradientMode.Vertical)
 
                         gpUs.FillPath(gpBrush, pth) 'background - if size-modified, work here
+                        gpBrush.Dispose()
 
                     Else
                         Dim brushSimple As New SolidBrush(clrMain)
                         gpUs.FillPath(brushSimple, pth) 'background - if size-modified, work here
+                        brushSimple.Dispose()
                     End If
+                    pth.Dispose()
 
                 End If
 

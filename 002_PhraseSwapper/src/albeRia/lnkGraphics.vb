@@ -168,10 +168,13 @@ Public Class lnkGraphics
                 ' top to the highlight colour at the bottom.
                 Dim gbrBackground As New LinearGradientBrush(oRect, clrMain, clrHighlight, LinearGradientMode.Vertical)
                 oGraphics.FillPath(gbrBackground, oPath)
+                gbrBackground.Dispose()
             Else
                 Dim br As New SolidBrush(clrMain)
                 oGraphics.FillPath(br, oPath)
+                br.Dispose()
             End If
+            oPath.Dispose()
 
             ' The fill covers the label's own text, so the text is drawn again on top with the
             ' label's font and fore colour.
