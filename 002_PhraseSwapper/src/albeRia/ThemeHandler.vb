@@ -128,11 +128,10 @@ Namespace albeRia
 
             End Get
             Set(ByVal value As String)
-                ' Names of five characters or fewer are ignored and the old name is kept: "Arial"
-                ' (5) is dropped and "Tahoma" (6) is taken. A Nothing value raises a
-                ' NullReferenceException at the length check. Whether the family is installed is
-                ' not checked.
-                If value.Length > 5 Then strFontName = value
+                ' Only an empty name is ignored and the old name kept: "Arial" (5) and "Tahoma" (6)
+                ' are both taken. A Nothing value raises a NullReferenceException at the length
+                ' check. Whether the family is installed is not checked.
+                If value.Length > 0 Then strFontName = value
 
             End Set
         End Property
@@ -221,6 +220,7 @@ Namespace albeRia
             ' Bold stays 9pt Bold in strFontName.
             e.TextFont = New Font(strFontName, e.TextFont.SizeInPoints, e.TextFont.Style)
             MyBase.OnRenderItemText(e)
+            e.TextFont.Dispose()
 
         End Sub
         Protected Overrides Sub OnRenderToolStripBackground(e As ToolStripRenderEventArgs)
@@ -301,6 +301,7 @@ Namespace albeRia
                         ' already there stays visible.
                         Dim brushClear As New SolidBrush(clrTranslucent)
                         gphBack.FillRectangle(brushClear, recBackgnd)
+                        brushClear.Dispose()
                     Else
                         ' Clear covers the whole clip area in the key colour before the path fill,
                         ' so the corners outside the rounded path keep this colour.
@@ -320,11 +321,14 @@ Namespace albeRia
                         gpBrush = New LinearGradientBrush(recBackgnd, clrMain, clrHighlight, LinearGradientMode.Vertical)
 
                         gphBack.FillPath(gpBrush, pth) 'background - if size-modified, work here
+                        gpBrush.Dispose()
                     Else
                         ' Plain clrMain fill; clrHighlight has no effect when skins are off.
                         Dim brushSimple As New SolidBrush(clrMain)
                         gphBack.FillPath(brushSimple, pth) 'background - if size-modified, work here
+                        brushSimple.Dispose()
                     End If
+                    pth.Dispose()
                     '---------------------------------------------------------------
 
                 End If
@@ -605,10 +609,13 @@ Namespace albeRia
                     gpBrush = New LinearGradientBrush(recGuage, clrMain, clrHighlight, LinearGradientMode.Vertical)
 
                     gpUs.FillPath(gpBrush, pth) 'background - if size-modified, work here
+                    gpBrush.Dispose()
                 Else
                     Dim brushSimple As New SolidBrush(clrMain)
                     gpUs.FillPath(brushSimple, pth) 'background - if size-modified, work here
+                    brushSimple.Dispose()
                 End If
+                pth.Dispose()
 
             End If
 
@@ -948,10 +955,13 @@ Namespace albeRia
                     gpBrush = New LinearGradientBrush(recGuage, clrMain, clrHighlight, LinearGradientMode.Vertical)
 
                     gpUs.FillPath(gpBrush, pth) 'background - if size-modified, work here
+                    gpBrush.Dispose()
                 Else
                     Dim brushSimple As New SolidBrush(clrMain)
                     gpUs.FillPath(brushSimple, pth) 'background - if size-modified, work here
+                    brushSimple.Dispose()
                 End If
+                pth.Dispose()
 
                 ' Draw the text onto the label using the text rendering.
                 TextRenderer.DrawText(gpUs, oLabel.Text, oLabel.Font, recGuage, oLabel.ForeColor, Color.Transparent, txtFmt)
