@@ -19,8 +19,8 @@ Partial Public Class frmMain
     Public Sub New()
         InitializeComponent()
 
-        ' The two flags are crossed on purpose, as in frmToolOptions.
-        boolDoSkins = My.Settings.opt_PlainWindows
+        ' Plain windows off: translucent skins and no frame, as in frmToolOptions.
+        boolDoSkins = Not My.Settings.opt_PlainWindows
         boolNoFrames = Not My.Settings.opt_PlainWindows
         clrTranslucent = Me.TransparencyKey
         clrMain = Color.Gainsboro
