@@ -307,4 +307,36 @@ Public Class RunTests
         EndForm(frm)
     End Sub
 
+    <Fact>
+    Public Sub FunctionListsWhoseEveryNameIsRefusedExcludeNoFormula()
+        ' Saved lists may hold names the Options dialog would refuse, such as ERROR.TYPE.
+        For Each colSaved As Specialized.StringCollection In {PhraseSwapper.My.MySettings.Default.opt_AcquireFormulaExclusion, PhraseSwapper.My.MySettings.Default.opt_SwapFormulaExclusion}
+            colSaved.Clear()
+            colSaved.Add("ERROR.TYPE")
+        Next
+        Dim frm As frmMain = StartForm()
+        Try
+            Answers("frmToolOptions") = Sub(d) DirectCast(d, frmToolOptions).btnOK.PerformClick()
+            frm.OptionsToolStripMenuItem.PerformClick()
+            Pump()
+            Pick(frm.btnTarget, SwapTarget("exclude-none.xlsx"))
+
+            frm.btnAcquire.PerformClick()
+            WaitForRun(frm)
+            Dim lstKeys As List(Of String) = LibraryKeys(frm.txtPhraseRepos.Text, PsMessages.lbl_044, "B3")
+            Assert.Contains("In stock", lstKeys)
+
+            Pick(frm.btnLibrary, MakeBook("exclude-none-lib.xlsx", AddressOf FillGlossary))
+            frm.cbRange.SelectedItem = "Terms"
+            Pump()
+            frm.btnSwap.PerformClick()
+            WaitForRun(frm)
+            Assert.Equal("=IF(A3>0,""En stock"",""Épuisé"")", OpenBook("exclude-none.xlsx").Worksheets("Stock").Range("B1").Formula)
+        Finally
+            EndForm(frm)
+            PhraseSwapper.My.MySettings.Default.Reset()
+        End Try
+    End Sub
+
+
 End Class

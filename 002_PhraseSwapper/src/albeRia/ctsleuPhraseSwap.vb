@@ -3558,7 +3558,7 @@ L2:
                         strAcquireExclusionList(intStored) = strListOfExcludedFormulas(i)
                     End If
                 Next
-                If 0 <= intStored Then Array.Resize(strAcquireExclusionList, intStored + 1)
+                Array.Resize(strAcquireExclusionList, intStored + 1)
             End If
 
         End Set
@@ -3581,7 +3581,7 @@ L2:
                         strSwapExclusionList(intStored) = strListOfExcludedFormulas(i)
                     End If
                 Next
-                If 0 <= intStored Then Array.Resize(strSwapExclusionList, intStored + 1)
+                Array.Resize(strSwapExclusionList, intStored + 1)
             End If
         End Set
     End Property
