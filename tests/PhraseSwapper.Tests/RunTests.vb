@@ -308,6 +308,26 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub ASecondMainFormSwapsWithTheLibraryPickedOnIt()
+        Dim frmFirst As frmMain = StartForm()
+        Dim frm As New frmMain
+        frm.Show()
+        Pump()
+        Pick(frm.btnTarget, SwapTarget("swap-second.xlsx"))
+        Pick(frm.btnLibrary, MakeBook("swap-second-lib.xlsx", AddressOf FillGlossary))
+        frm.cbRange.SelectedItem = "Terms"
+        Pump()
+
+        frm.btnSwap.PerformClick()
+        WaitForRun(frm)
+
+        Assert.Equal("Prix unitaire", OpenBook("swap-second.xlsx").Worksheets("Stock").Range("A1").Value)
+        Assert.Equal("", frmFirst.txtPhraseRepos.Text)
+        EndForm(frm)
+        EndForm(frmFirst)
+    End Sub
+
+    <Fact>
     Public Sub FunctionListsWhoseEveryNameIsRefusedExcludeNoFormula()
         ' Saved lists may hold names the Options dialog would refuse, such as ERROR.TYPE.
         For Each colSaved As Specialized.StringCollection In {PhraseSwapper.My.MySettings.Default.opt_AcquireFormulaExclusion, PhraseSwapper.My.MySettings.Default.opt_SwapFormulaExclusion}

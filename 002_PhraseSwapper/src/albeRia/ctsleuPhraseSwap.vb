@@ -569,7 +569,7 @@ L1:
     End Function
 
     ''' <summary>
-    ''' Reads location, range name, cell and sheet from frmMain's controls. Unselected controls give
+    ''' Reads location, range name, cell and sheet from oForm's controls. Unselected controls give
     ''' empty strings.
     ''' </summary>
     Friend Sub SetLibrary(ByVal oForm As frmMain, ByVal xlThisApp As Excel.Application, Optional ByVal boolForceRangeNames As Boolean = False)
@@ -582,12 +582,12 @@ L1:
         strSheet = ""
         strRange = ""
 
-        strLocation = frmMain.txtPhraseRepos.Text
+        strLocation = oForm.txtPhraseRepos.Text
 
         ' -- likely the true address is the only way to get it here
-        If frmMain.cbRange.SelectedIndex >= 0 Then strRange = frmMain.cbRange.Items.Item(frmMain.cbRange.SelectedIndex).ToString
-        If Not frmMain.txtCellRef.Text Is Nothing Then strCell = frmMain.txtCellRef.Text.ToString
-        If frmMain.cbPhraseSht.SelectedIndex >= 0 Then strSheet = frmMain.cbPhraseSht.Items.Item(frmMain.cbPhraseSht.SelectedIndex).ToString
+        If oForm.cbRange.SelectedIndex >= 0 Then strRange = oForm.cbRange.Items.Item(oForm.cbRange.SelectedIndex).ToString
+        If Not oForm.txtCellRef.Text Is Nothing Then strCell = oForm.txtCellRef.Text.ToString
+        If oForm.cbPhraseSht.SelectedIndex >= 0 Then strSheet = oForm.cbPhraseSht.Items.Item(oForm.cbPhraseSht.SelectedIndex).ToString
 
         ' Keeps an application already set; GetUserRunPrefs, by contrast, replaces a different
         ' one.
