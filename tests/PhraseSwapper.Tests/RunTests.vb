@@ -307,6 +307,45 @@ Public Class RunTests
         EndForm(frm)
     End Sub
 
+    ''' <summary>A library sheet of key phrases and replacements, named as a range.</summary>
+    Private Shared Function Library(ByVal strName As String, ByVal ParamArray strPairs()() As String) As String
+        Return MakeBook(strName, Sub(wb)
+                                     Dim ws As IXLWorksheet = wb.AddWorksheet("Pairs")
+                                     ws.Cell("B2").Value = "Key"
+                                     ws.Cell("C2").Value = "Replacement"
+                                     ws.Range("B2:C2").Style.Font.Bold = True
+                                     For intRow As Integer = 0 To strPairs.Length - 1
+                                         ws.Cell(intRow + 3, 2).Value = strPairs(intRow)(0)
+                                         ws.Cell(intRow + 3, 3).Value = strPairs(intRow)(1)
+                                     Next
+                                     wb.DefinedNames.Add("Pairs", "Pairs!$B$3:$C$" & (strPairs.Length + 2))
+                                 End Sub)
+    End Function
+
+    <Fact>
+    Public Sub SwapChangesEachOfSeveralConditionsOnOneRangeOnce()
+        Dim frm As frmMain = StartForm()
+        Pick(frm.btnTarget, MakeBook("swap-conditions.xlsx", Sub(wb)
+                                                                 Dim ws As IXLWorksheet = wb.AddWorksheet("Doors")
+                                                                 ws.Cell("A1").Value = 1
+                                                                 ws.Cell("A2").Value = 2
+                                                                 ws.Range("A1:A2").AddConditionalFormat().WhenIsTrue("B1=""Open""").Fill.BackgroundColor = XLColor.Green
+                                                                 ws.Range("A1:A2").AddConditionalFormat().WhenIsTrue("C1=""Closed""").Fill.BackgroundColor = XLColor.Red
+                                                             End Sub))
+        ' The library exchanges the two words.
+        Pick(frm.btnLibrary, Library("swap-conditions-lib.xlsx", {"Open", "Closed"}, {"Closed", "Open"}))
+        frm.cbRange.SelectedItem = "Pairs"
+        Pump()
+
+        frm.btnSwap.PerformClick()
+        WaitForRun(frm)
+
+        Dim oConditions As Excel.FormatConditions = OpenBook("swap-conditions.xlsx").Worksheets("Doors").Range("A1").FormatConditions
+        Assert.Equal({"=B1=""Closed""", "=C1=""Open"""}, {oConditions.Item(1).Formula1, oConditions.Item(2).Formula1})
+        Assert.Contains(PsMessages.lbl_080 & "2 ", frm.lblStatus.Text)
+        EndForm(frm)
+    End Sub
+
     <Fact>
     Public Sub ASecondMainFormSwapsWithTheLibraryPickedOnIt()
         Dim frmFirst As frmMain = StartForm()

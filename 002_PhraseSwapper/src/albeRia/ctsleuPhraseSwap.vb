@@ -2388,10 +2388,15 @@ L1:
                                     End If
                                 Next
                                 If 0 < intFCIndex Then
-                                    boolMatch = True
-                                    boolMatch = strListOfF2(index) = formatcondition.Formula2
+                                    ' Every record kept for the same AppliesTo is compared, each
+                                    ' with its own Formula1 and Formula2.
                                     index = Array.IndexOf(strListOfIndexed, strAppliesTo, 0)
-                                    boolFound = (0 <= index) AndAlso (strListOFF1(index) = formatcondition.Formula1) AndAlso boolMatch
+                                    Do While 0 <= index AndAlso Not boolFound
+                                        boolMatch = True
+                                        boolMatch = strListOfF2(index) = formatcondition.Formula2
+                                        boolFound = (strListOFF1(index) = formatcondition.Formula1) AndAlso boolMatch
+                                        index = Array.IndexOf(strListOfIndexed, strAppliesTo, index + 1)
+                                    Loop
                                 End If
                                 On Error GoTo L1
                             End If
