@@ -323,6 +323,44 @@ Public Class RunTests
     End Function
 
     <Fact>
+    Public Sub SwapWritesAReplacementThatOnlyChangesCapitalsInEveryPlace()
+        Dim strTarget As String = MakeBook("swap-caps.xlsx", Sub(wb)
+                                                                 Dim wsStock As IXLWorksheet = wb.AddWorksheet("Stock")
+                                                                 wsStock.Cell("A1").Value = "unit price"
+                                                                 wsStock.Cell("A2").Value = 0
+                                                                 wsStock.Cell("A2").CreateComment().AddText("sold out")
+                                                                 wsStock.Cell("B1").FormulaA1 = "IF(A2>0,""in stock"",""sold out"")"
+                                                                 With wsStock.Cell("D1").CreateDataValidation()
+                                                                     .List("""in stock,sold out""")
+                                                                     .InputTitle = "unit price"
+                                                                 End With
+                                                                 wsStock.Range("A1:A2").AddConditionalFormat().WhenIsTrue("A1=""sold out""").Fill.BackgroundColor = XLColor.Red
+                                                                 wsStock.PageSetup.Header.Center.AddText("unit price")
+                                                                 wb.DefinedNames.Add("Status", """in stock""")
+                                                             End Sub)
+        Dim frm As frmMain = StartForm()
+        Pick(frm.btnTarget, strTarget)
+        Pick(frm.btnLibrary, Library("swap-caps-lib.xlsx", {"unit price", "Unit Price"}, {"in stock", "In Stock"}, {"sold out", "Sold Out"}))
+        frm.cbRange.SelectedItem = "Pairs"
+        Pump()
+
+        frm.btnSwap.PerformClick()
+        WaitForRun(frm)
+
+        Dim wbk As Excel.Workbook = OpenBook("swap-caps.xlsx")
+        Dim ws As Excel.Worksheet = wbk.Worksheets("Stock")
+        Assert.Equal("Unit Price", ws.Range("A1").Value)
+        Assert.Equal("Sold Out", ws.Range("A2").Comment.Text())
+        Assert.Equal("=IF(A2>0,""In Stock"",""Sold Out"")", ws.Range("B1").Formula)
+        Assert.Equal("Unit Price", ws.Range("D1").Validation.InputTitle)
+        Assert.Equal("In Stock,Sold Out", ws.Range("D1").Validation.Formula1)
+        Assert.Equal("=A1=""Sold Out""", ws.Range("A1").FormatConditions.Item(1).Formula1)
+        Assert.Equal("Unit Price", ws.PageSetup.CenterHeader)
+        Assert.Equal("=""In Stock""", wbk.Names.Cast(Of Excel.Name).First(Function(n) n.Name = "Status").RefersTo)
+        EndForm(frm)
+    End Sub
+
+    <Fact>
     Public Sub SwapChangesEachOfSeveralConditionsOnOneRangeOnce()
         Dim frm As frmMain = StartForm()
         Pick(frm.btnTarget, MakeBook("swap-conditions.xlsx", Sub(wb)

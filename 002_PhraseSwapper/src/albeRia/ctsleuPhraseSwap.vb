@@ -1506,7 +1506,7 @@ L4:
                     strNEWHeadFoot = HeaderFooterBuild(strWork, varPhraseList)
                     ' get the correct usable form of the string
 
-                    If strNEWHeadFoot <> strWork Then
+                    If StrComp(strNEWHeadFoot, strWork, CompareMethod.Binary) <> 0 Then
 
                         ' Counts changed header or footer parts, not phrases.
                         intSwapsMade = intSwapsMade + 1
@@ -1590,17 +1590,17 @@ L1:
                         strWork = HeaderFooterBuild(strWork, varPhraseList)
                         ' get the correct usable form of the string
                         Select Case intHF
-                            Case 1 : If pgsTemp.LeftHeader = strWork Then Exit Select
+                            Case 1 : If StrComp(pgsTemp.LeftHeader, strWork, CompareMethod.Binary) = 0 Then Exit Select
                                 pgsTemp.LeftHeader = strWork
-                            Case 2 : If pgsTemp.CenterHeader = strWork Then Exit Select
+                            Case 2 : If StrComp(pgsTemp.CenterHeader, strWork, CompareMethod.Binary) = 0 Then Exit Select
                                 pgsTemp.CenterHeader = strWork
-                            Case 3 : If pgsTemp.RightHeader = strWork Then Exit Select
+                            Case 3 : If StrComp(pgsTemp.RightHeader, strWork, CompareMethod.Binary) = 0 Then Exit Select
                                 pgsTemp.RightHeader = strWork
-                            Case 4 : If pgsTemp.LeftFooter = strWork Then Exit Select
+                            Case 4 : If StrComp(pgsTemp.LeftFooter, strWork, CompareMethod.Binary) = 0 Then Exit Select
                                 pgsTemp.LeftFooter = strWork
-                            Case 5 : If pgsTemp.CenterFooter = strWork Then Exit Select
+                            Case 5 : If StrComp(pgsTemp.CenterFooter, strWork, CompareMethod.Binary) = 0 Then Exit Select
                                 pgsTemp.CenterFooter = strWork
-                            Case 6 : If Not pgsTemp.RightFooter = strWork Then
+                            Case 6 : If StrComp(pgsTemp.RightFooter, strWork, CompareMethod.Binary) <> 0 Then
                                     pgsTemp.RightFooter = strWork
                                 End If
                             Case Else
@@ -1663,7 +1663,7 @@ L1:
                     strWorkComment = ""
                     ' must be the text to avoid bolding
                     strWorkComment = GetFromList(CurrentComment.Text, varPhraseList, False)
-                    If CurrentComment.Text <> strWorkComment Then
+                    If StrComp(CurrentComment.Text, strWorkComment, CompareMethod.Binary) <> 0 Then
                         intSwapsMade = intSwapsMade + 1
                         ' A bold first character is taken as the sign of an author prefix. After
                         ' the swap, the whole text is unbolded and bold is set on the characters
@@ -1779,7 +1779,7 @@ L1:
                     If boolReplaceMe Then
                         Dim strBAT As String = ""
                         strBAT = GetFromList(strAlt, varPhraseList, False)
-                        If strBAT <> strAlt AndAlso strAlt.Length > 0 Then
+                        If StrComp(strBAT, strAlt, CompareMethod.Binary) <> 0 AndAlso strAlt.Length > 0 Then
                             theShape.AlternativeText = strBAT
                         End If
                         intSwapsMade = intSwapsMade + 1
@@ -2259,7 +2259,7 @@ L1:
                                         ' mapped to Oui is written back as Oui,No,Maybe.
                                         strAddress = BuildPhraseFromParts(strWork, False, ",", varPhraseList)
                                         ' get the correct usable form of the string
-                                        If strAddress <> strWork Then
+                                        If StrComp(strAddress, strWork, CompareMethod.Binary) <> 0 Then
                                             ' Formula1 and Formula2 are written through Modify,
                                             ' which keeps the cell's current validation type.
                                             Select Case intCount
@@ -2424,12 +2424,12 @@ L1:
                                     End If
                                 End If
                                 If Err.Number = 0 AndAlso strNewOriginalFormat.Length > 0 Then
-                                    If strNewFormat <> strFormat OrElse _
-                                            strOriginalFormat <> strNewOriginalFormat Then
+                                    If StrComp(strNewFormat, strFormat, CompareMethod.Binary) <> 0 OrElse _
+                                            StrComp(strOriginalFormat, strNewOriginalFormat, CompareMethod.Binary) <> 0 Then
                                         formatcondition.Modify(Excel.XlFormatConditionType.xlExpression, , strNewFormat, strOriginalFormat)
                                         intSwapsMade = intSwapsMade + 1
                                     End If
-                                ElseIf strNewFormat <> strFormat Then
+                                ElseIf StrComp(strNewFormat, strFormat, CompareMethod.Binary) <> 0 Then
                                     formatcondition.Modify(Excel.XlFormatConditionType.xlExpression, , strNewFormat)
                                     intSwapsMade = intSwapsMade + 1
                                 End If
@@ -2529,7 +2529,7 @@ L1:
                                 ' the acquire list decides.
                                 strNewFormula = ""
                                 strNewFormula = BuildPhraseFromParts(meltemex.Formula.ToString, True, Chr(34), varPhraseList)
-                                If strNewFormula <> meltemex.Formula.ToString Then
+                                If StrComp(strNewFormula, meltemex.Formula.ToString, CompareMethod.Binary) <> 0 Then
                                     boolGO = True
                                     ' Only reached when the rebuilt formula differs, so an
                                     ' unchanged formula is never asked about.
@@ -2646,7 +2646,7 @@ L1:
                     strNewFormula = ""
                     strNewFormula = BuildPhraseFromParts(strThisFormula, True, Chr(34), varPhraseList)
                     Try
-                        If strNewFormula <> strThisFormula Then
+                        If StrComp(strNewFormula, strThisFormula, CompareMethod.Binary) <> 0 Then
                             ' A RefersTo that Excel rejects is left as it was and not counted.
                             theName.RefersTo = strNewFormula
                             intSwapsMade = intSwapsMade + 1
@@ -2695,7 +2695,7 @@ L1:
                             If boolReplaceMe Then
                                 strWork = ""
                                 strWork = GetFromList(meltemex.Value.ToString, varPhraseList, False)
-                                If meltemex.Value.ToString <> strWork Then
+                                If StrComp(meltemex.Value.ToString, strWork, CompareMethod.Binary) <> 0 Then
                                     boolWork = True
                                     If boolCheckVal_W_User Then
                                         strComment = ""
@@ -2906,7 +2906,7 @@ L1:
                                 End If
 
                                 If boolIsFormula Then
-                                    If strOldWord <> varStringsPresent(i) Then
+                                    If StrComp(strOldWord, varStringsPresent(i), CompareMethod.Binary) <> 0 Then
                                         ' Quotes inside a replacement are doubled so the result
                                         ' stays a valid literal. For example, Say "hi" is written
                                         ' as "Say ""hi""" inside the formula.
