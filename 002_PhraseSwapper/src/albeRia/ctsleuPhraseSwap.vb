@@ -1781,8 +1781,8 @@ L1:
                         strBAT = GetFromList(strAlt, varPhraseList, False)
                         If StrComp(strBAT, strAlt, CompareMethod.Binary) <> 0 AndAlso strAlt.Length > 0 Then
                             theShape.AlternativeText = strBAT
+                            intSwapsMade = intSwapsMade + 1
                         End If
-                        intSwapsMade = intSwapsMade + 1
                     Else
                         If strAlt.Length >= intMinPhraseLength Then
                             varPhraseList = AddToListIfNeeded(strAlt.Trim, varPhraseList)
