@@ -3092,13 +3092,15 @@ L1:
     ''' Adds one trimmed phrase to the source column of the library array and to strSyncList, and
     ''' keeps the two in step: row p of varList and index p of strSyncList always hold the same
     ''' phrase. The array comes back unchanged for a non-phrase, at the row cap, past the run limit,
-    ''' or for a duplicate.
+    ''' for a duplicate, or after an error.
     ''' </summary>
     Private Function AddToListIfNeeded(ByVal strPhrase As String, ByVal varList As String(,)) As String(,)
         Dim x, y, p, q, z, r As Integer
         ' -- handy-dandy onErrResume statement
         On Error GoTo L1
         ' -- end of error alternative
+        ' An error below resumes at L0 and hands back the list as it came in, never Nothing.
+        AddToListIfNeeded = varList
         Dim boolFound As Boolean = False
         strPhrase = Trim(strPhrase)
         If IsPhrase(strPhrase) Then
