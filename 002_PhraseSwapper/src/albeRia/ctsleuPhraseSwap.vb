@@ -3509,7 +3509,7 @@ L2:
     ''' <summary>
     ''' Dropping the reference makes ExecuteSwap do nothing once the workbook has closed.
     ''' </summary>
-    Private Sub wbkSource_BeforeClose(ByVal Cancel As Boolean)
+    Private Sub wbkSource_BeforeClose(ByRef Cancel As Boolean) Handles wbkSource.BeforeClose
         wbkSource = Nothing
     End Sub
 
