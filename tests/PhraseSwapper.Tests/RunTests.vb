@@ -307,4 +307,133 @@ Public Class RunTests
         EndForm(frm)
     End Sub
 
+    ''' <summary>A library sheet of key phrases and replacements, named as a range.</summary>
+    Private Shared Function Library(ByVal strName As String, ByVal ParamArray strPairs()() As String) As String
+        Return MakeBook(strName, Sub(wb)
+                                     Dim ws As IXLWorksheet = wb.AddWorksheet("Pairs")
+                                     ws.Cell("B2").Value = "Key"
+                                     ws.Cell("C2").Value = "Replacement"
+                                     ws.Range("B2:C2").Style.Font.Bold = True
+                                     For intRow As Integer = 0 To strPairs.Length - 1
+                                         ws.Cell(intRow + 3, 2).Value = strPairs(intRow)(0)
+                                         ws.Cell(intRow + 3, 3).Value = strPairs(intRow)(1)
+                                     Next
+                                     wb.DefinedNames.Add("Pairs", "Pairs!$B$3:$C$" & (strPairs.Length + 2))
+                                 End Sub)
+    End Function
+
+    <Fact>
+    Public Sub SwapWritesAReplacementThatOnlyChangesCapitalsInEveryPlace()
+        Dim strTarget As String = MakeBook("swap-caps.xlsx", Sub(wb)
+                                                                 Dim wsStock As IXLWorksheet = wb.AddWorksheet("Stock")
+                                                                 wsStock.Cell("A1").Value = "unit price"
+                                                                 wsStock.Cell("A2").Value = 0
+                                                                 wsStock.Cell("A2").CreateComment().AddText("sold out")
+                                                                 wsStock.Cell("B1").FormulaA1 = "IF(A2>0,""in stock"",""sold out"")"
+                                                                 With wsStock.Cell("D1").CreateDataValidation()
+                                                                     .List("""in stock,sold out""")
+                                                                     .InputTitle = "unit price"
+                                                                 End With
+                                                                 wsStock.Range("A1:A2").AddConditionalFormat().WhenIsTrue("A1=""sold out""").Fill.BackgroundColor = XLColor.Red
+                                                                 wsStock.PageSetup.Header.Center.AddText("unit price")
+                                                                 wb.DefinedNames.Add("Status", """in stock""")
+                                                             End Sub)
+        Dim frm As frmMain = StartForm()
+        Pick(frm.btnTarget, strTarget)
+        Pick(frm.btnLibrary, Library("swap-caps-lib.xlsx", {"unit price", "Unit Price"}, {"in stock", "In Stock"}, {"sold out", "Sold Out"}))
+        frm.cbRange.SelectedItem = "Pairs"
+        Pump()
+
+        frm.btnSwap.PerformClick()
+        WaitForRun(frm)
+
+        Dim wbk As Excel.Workbook = OpenBook("swap-caps.xlsx")
+        Dim ws As Excel.Worksheet = wbk.Worksheets("Stock")
+        Assert.Equal("Unit Price", ws.Range("A1").Value)
+        Assert.Equal("Sold Out", ws.Range("A2").Comment.Text())
+        Assert.Equal("=IF(A2>0,""In Stock"",""Sold Out"")", ws.Range("B1").Formula)
+        Assert.Equal("Unit Price", ws.Range("D1").Validation.InputTitle)
+        Assert.Equal("In Stock,Sold Out", ws.Range("D1").Validation.Formula1)
+        Assert.Equal("=A1=""Sold Out""", ws.Range("A1").FormatConditions.Item(1).Formula1)
+        Assert.Equal("Unit Price", ws.PageSetup.CenterHeader)
+        Assert.Equal("=""In Stock""", wbk.Names.Cast(Of Excel.Name).First(Function(n) n.Name = "Status").RefersTo)
+        EndForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub SwapChangesEachOfSeveralConditionsOnOneRangeOnce()
+        Dim frm As frmMain = StartForm()
+        Pick(frm.btnTarget, MakeBook("swap-conditions.xlsx", Sub(wb)
+                                                                 Dim ws As IXLWorksheet = wb.AddWorksheet("Doors")
+                                                                 ws.Cell("A1").Value = 1
+                                                                 ws.Cell("A2").Value = 2
+                                                                 ws.Range("A1:A2").AddConditionalFormat().WhenIsTrue("B1=""Open""").Fill.BackgroundColor = XLColor.Green
+                                                                 ws.Range("A1:A2").AddConditionalFormat().WhenIsTrue("C1=""Closed""").Fill.BackgroundColor = XLColor.Red
+                                                             End Sub))
+        ' The library exchanges the two words.
+        Pick(frm.btnLibrary, Library("swap-conditions-lib.xlsx", {"Open", "Closed"}, {"Closed", "Open"}))
+        frm.cbRange.SelectedItem = "Pairs"
+        Pump()
+
+        frm.btnSwap.PerformClick()
+        WaitForRun(frm)
+
+        Dim oConditions As Excel.FormatConditions = OpenBook("swap-conditions.xlsx").Worksheets("Doors").Range("A1").FormatConditions
+        Assert.Equal({"=B1=""Closed""", "=C1=""Open"""}, {oConditions.Item(1).Formula1, oConditions.Item(2).Formula1})
+        Assert.Contains(PsMessages.lbl_080 & "2 ", frm.lblStatus.Text)
+        EndForm(frm)
+    End Sub
+
+    <Fact>
+    Public Sub ASecondMainFormSwapsWithTheLibraryPickedOnIt()
+        Dim frmFirst As frmMain = StartForm()
+        Dim frm As New frmMain
+        frm.Show()
+        Pump()
+        Pick(frm.btnTarget, SwapTarget("swap-second.xlsx"))
+        Pick(frm.btnLibrary, MakeBook("swap-second-lib.xlsx", AddressOf FillGlossary))
+        frm.cbRange.SelectedItem = "Terms"
+        Pump()
+
+        frm.btnSwap.PerformClick()
+        WaitForRun(frm)
+
+        Assert.Equal("Prix unitaire", OpenBook("swap-second.xlsx").Worksheets("Stock").Range("A1").Value)
+        Assert.Equal("", frmFirst.txtPhraseRepos.Text)
+        EndForm(frm)
+        EndForm(frmFirst)
+    End Sub
+
+    <Fact>
+    Public Sub FunctionListsWhoseEveryNameIsRefusedExcludeNoFormula()
+        ' Saved lists may hold names the Options dialog would refuse, such as ERROR.TYPE.
+        For Each colSaved As Specialized.StringCollection In {PhraseSwapper.My.MySettings.Default.opt_AcquireFormulaExclusion, PhraseSwapper.My.MySettings.Default.opt_SwapFormulaExclusion}
+            colSaved.Clear()
+            colSaved.Add("ERROR.TYPE")
+        Next
+        Dim frm As frmMain = StartForm()
+        Try
+            Answers("frmToolOptions") = Sub(d) DirectCast(d, frmToolOptions).btnOK.PerformClick()
+            frm.OptionsToolStripMenuItem.PerformClick()
+            Pump()
+            Pick(frm.btnTarget, SwapTarget("exclude-none.xlsx"))
+
+            frm.btnAcquire.PerformClick()
+            WaitForRun(frm)
+            Dim lstKeys As List(Of String) = LibraryKeys(frm.txtPhraseRepos.Text, PsMessages.lbl_044, "B3")
+            Assert.Contains("In stock", lstKeys)
+
+            Pick(frm.btnLibrary, MakeBook("exclude-none-lib.xlsx", AddressOf FillGlossary))
+            frm.cbRange.SelectedItem = "Terms"
+            Pump()
+            frm.btnSwap.PerformClick()
+            WaitForRun(frm)
+            Assert.Equal("=IF(A3>0,""En stock"",""Épuisé"")", OpenBook("exclude-none.xlsx").Worksheets("Stock").Range("B1").Formula)
+        Finally
+            EndForm(frm)
+            PhraseSwapper.My.MySettings.Default.Reset()
+        End Try
+    End Sub
+
+
 End Class
