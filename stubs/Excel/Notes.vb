@@ -355,6 +355,27 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
+        ''' <summary>xlCellValue for a cell-value condition, xlExpression for any other.</summary>
+        Public ReadOnly Property Type As Integer
+            Get
+                Return Read(Function() If(XL.ConditionalFormatType = XLConditionalFormatType.CellIs, XlFormatConditionType.xlCellValue, XlFormatConditionType.xlExpression))
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' A cell-value condition's comparison as Excel numbers it (xlBetween 1 to xlLessEqual 8);
+        ''' any other condition has none and throws, as in Excel.
+        ''' </summary>
+        Public ReadOnly Property [Operator] As Integer
+            Get
+                Return Read(Function()
+                                If XL.ConditionalFormatType <> XLConditionalFormatType.CellIs Then Throw New InvalidOperationException("The condition has no operator.")
+                                ' By XLCFOperator: Equal, NotEqual, GreaterThan, LessThan, EqualOrGreaterThan, EqualOrLessThan, Between, NotBetween.
+                                Return {3, 4, 5, 6, 7, 8, 1, 2}(XL.Operator)
+                            End Function)
+            End Get
+        End Property
+
         Public ReadOnly Property AppliesTo As Range
             Get
                 Return Read(Function() New Range(Sheet, XL.Ranges.Select(
@@ -366,7 +387,8 @@ Namespace Microsoft.Office.Interop.Excel
         ''' <summary>
         ''' Gives the condition new formulas, written in A1 style as the application's reference
         ''' style is (R1C1 references are refused). xlExpression turns a cell-value condition into a
-        ''' formula condition with the same format.
+        ''' formula condition with the same format; xlCellValue keeps a cell-value condition and its
+        ''' comparison (Operator is not changed here).
         ''' </summary>
         Public Sub Modify(Type As XlFormatConditionType, Optional [Operator] As Object = Nothing,
                           Optional Formula1 As Object = Nothing, Optional Formula2 As Object = Nothing)

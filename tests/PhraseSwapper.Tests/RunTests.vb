@@ -37,6 +37,7 @@ Public Class RunTests
                                                              ws.Cell("A1").CreateComment().AddText("Check this price")
                                                              ws.Cell("A2").Value = 5
                                                              ws.Cell("B1").FormulaA1 = "IF(A2>0,""In stock"",""Sold out"")"
+                                                             ws.Cell("B2").FormulaA1 = "IF(A2>0,""Say """"hi"""" now"",""Sold out"")"
                                                              With ws.Cell("C1").CreateDataValidation()
                                                                  .List("""Red,Green,Blue""")
                                                                  .InputTitle = "Pick colour"
@@ -53,7 +54,7 @@ Public Class RunTests
         WaitForRun(frm)
 
         Dim lstKeys As List(Of String) = LibraryKeys(frm.txtPhraseRepos.Text, PsMessages.lbl_044, "B3")
-        For Each strPhrase As String In {"Unit price", "Check this price", "In stock", "Sold out", "Overdue", "Red", "Green", "Blue",
+        For Each strPhrase As String In {"Unit price", "Check this price", "In stock", "Sold out", "Say ""hi"" now", "Overdue", "Red", "Green", "Blue",
                                          "Pick colour", "Choose one colour", "Hello there", "Quarterly Report", "Prices"}
             Assert.Contains(strPhrase, lstKeys)
         Next
@@ -143,6 +144,7 @@ Public Class RunTests
                                                                 .InputTitle = "Unit price"
                                                             End With
                                                             wsStock.Range("A1:A2").AddConditionalFormat().WhenIsTrue("A1=""Sold out""").Fill.BackgroundColor = XLColor.Red
+                                                            wsStock.Range("B1").AddConditionalFormat().WhenEquals("""Sold out""").Fill.BackgroundColor = XLColor.Red
                                                             wsStock.PageSetup.Header.Center.AddText("Unit price")
                                                             wb.DefinedNames.Add("Status", """In stock""")
                                                         End Sub)
@@ -164,6 +166,9 @@ Public Class RunTests
         Assert.Equal("Prix unitaire", ws.Range("D1").Validation.InputTitle)
         Assert.Equal("En stock,Épuisé", ws.Range("D1").Validation.Formula1)
         Assert.Equal("=A1=""Épuisé""", ws.Range("A1").FormatConditions.Item(1).Formula1)
+        ' A cell-value condition stays one.
+        Assert.Equal(Excel.XlFormatConditionType.xlCellValue, CType(ws.Range("B1").FormatConditions.Item(1).Type, Excel.XlFormatConditionType))
+        Assert.Equal("=""Épuisé""", ws.Range("B1").FormatConditions.Item(1).Formula1)
         Assert.Equal("Prix unitaire", ws.PageSetup.CenterHeader)
         Assert.Equal("=""En stock""", wbk.Names.Cast(Of Excel.Name).First(Function(n) n.Name = "Status").RefersTo)
         Assert.StartsWith(PsMessages.lbl_057, frm.lblStatus.Text)

@@ -75,34 +75,6 @@ Public Class UtilityTests
     End Sub
 
     <Fact>
-    Public Sub AcquireTakesTheLiteralsOfAFormulaWithDoubledQuotes()
-        Dim strPath As String = MakeBook("utility-quotes.xlsx", Sub(wb)
-                                                                    Dim ws As IXLWorksheet = wb.AddWorksheet("Prices")
-                                                                    ws.Cell("A2").Value = 5
-                                                                    ws.Cell("B1").FormulaA1 = "IF(A2>0,""Say """"hi"""" now"",""Sold out"")"
-                                                                End Sub)
-        Dim frm As frmMain = StartForm()
-        frm.OpenTheFile(strPath)
-        frm.lstOpenWbks.SelectedItem = IO.Path.GetFileName(strPath)
-        Fire(frm.lstOpenWbks, "Click")
-        frm.btnTarget.PerformClick()
-        Pump()
-
-        frm.btnAcquire.PerformClick()
-        WaitForRun(frm)
-
-        Dim lstKeys As New List(Of String)
-        Dim rngCell As Excel.Range = OpenBook(frm.txtPhraseRepos.Text).Worksheets(PsMessages.lbl_044).Range("B3")
-        Do While rngCell.Value IsNot Nothing
-            lstKeys.Add(rngCell.Value.ToString)
-            rngCell = rngCell.Offset(1, 0)
-        Loop
-        Assert.Contains("Say ""hi"" now", lstKeys)
-        Assert.Contains("Sold out", lstKeys)
-        EndForm(frm)
-    End Sub
-
-    <Fact>
     Public Sub FindingAnOpenWorkbookLeavesEventsOffDuringARun()
         Dim strPath As String = MakeBook("utility-events.xlsx", Sub(wb) wb.AddWorksheet("Prices"))
         Dim app As New Excel.Application()

@@ -2423,14 +2423,16 @@ L1:
                                         strOriginalFormat = BuildPhraseFromParts(strNewOriginalFormat, True, Chr(34), varPhraseList)
                                     End If
                                 End If
+                                ' Modify gets the condition's own type, and a cell-value condition its own
+                                ' comparison, so the rule tests what it tested before.
                                 If Err.Number = 0 AndAlso strNewOriginalFormat.Length > 0 Then
                                     If StrComp(strNewFormat, strFormat, CompareMethod.Binary) <> 0 OrElse _
                                             StrComp(strOriginalFormat, strNewOriginalFormat, CompareMethod.Binary) <> 0 Then
-                                        formatcondition.Modify(Excel.XlFormatConditionType.xlExpression, , strNewFormat, strOriginalFormat)
+                                        formatcondition.Modify(formatcondition.Type, If(formatcondition.Type = Excel.XlFormatConditionType.xlCellValue, formatcondition.Operator, System.Type.Missing), strNewFormat, strOriginalFormat)
                                         intSwapsMade = intSwapsMade + 1
                                     End If
                                 ElseIf StrComp(strNewFormat, strFormat, CompareMethod.Binary) <> 0 Then
-                                    formatcondition.Modify(Excel.XlFormatConditionType.xlExpression, , strNewFormat)
+                                    formatcondition.Modify(formatcondition.Type, If(formatcondition.Type = Excel.XlFormatConditionType.xlCellValue, formatcondition.Operator, System.Type.Missing), strNewFormat)
                                     intSwapsMade = intSwapsMade + 1
                                 End If
                                 ' The record is kept whether or not anything changed, so an
