@@ -93,6 +93,18 @@ Friend Module FormHost
         Pump()
     End Sub
 
+    ''' <summary>Opens a workbook and makes it the target or the library with that button.</summary>
+    Friend Function Pick(ByVal btnRole As Button, ByVal strPath As String) As String
+        Dim frm As frmMain = DirectCast(btnRole.FindForm(), frmMain)
+        Dim strName As String = IO.Path.GetFileName(strPath)
+        frm.OpenTheFile(strPath)
+        frm.lstOpenWbks.SelectedItem = strName
+        Fire(frm.lstOpenWbks, "Click")
+        btnRole.PerformClick()
+        Pump()
+        Return strName
+    End Function
+
     Friend Function FileDrop(ByVal ParamArray strPaths() As String) As DragEventArgs
         Return New DragEventArgs(New DataObject(DataFormats.FileDrop, strPaths), 0, 0, 0, DragDropEffects.All, DragDropEffects.None)
     End Function

@@ -228,15 +228,11 @@ Public Class PickingAndFormTests
     <Fact>
     Public Sub TheHeadingPickersListEachHeadingOnceAndTheColumnBoxesTakeAnyNumber()
         Dim frm As frmMain = StartForm()
-        frm.OpenTheFile(MakeBook("headings.xlsx", Sub(wb)
-                                                      wb.AddWorksheet("Pairs").Cell("B2").InsertData({New Object() {"Key", "Key", "German"},
-                                                                                                      New Object() {"Total", "Summe", "Gesamt"}})
-                                                      wb.DefinedNames.Add("Terms", "Pairs!$B$3:$D$3")
-                                                  End Sub))
-        frm.lstOpenWbks.SelectedItem = "headings.xlsx"
-        Fire(frm.lstOpenWbks, "Click")
-        frm.btnLibrary.PerformClick()
-        Pump()
+        Pick(frm.btnLibrary, MakeBook("headings.xlsx", Sub(wb)
+                                                           wb.AddWorksheet("Pairs").Cell("B2").InsertData({New Object() {"Key", "Key", "German"},
+                                                                                                           New Object() {"Total", "Summe", "Gesamt"}})
+                                                           wb.DefinedNames.Add("Terms", "Pairs!$B$3:$D$3")
+                                                       End Sub))
         frm.cbRange.SelectedItem = "Terms"
         frm.cbxHasHeaders.Checked = True
         Assert.Equal({"Key", "German"}, Items(frm.cbKeyPhraseCol.Items))

@@ -6,18 +6,6 @@ Imports Excel = Microsoft.Office.Interop.Excel
 ' Acquire and Swap, started from the form as a user starts them.
 Public Class RunTests
 
-    ' Opens a workbook and makes it the target or the library with that button.
-    Private Shared Function Pick(ByVal btnRole As Button, ByVal strPath As String) As String
-        Dim frm As frmMain = DirectCast(btnRole.FindForm(), frmMain)
-        Dim strName As String = IO.Path.GetFileName(strPath)
-        frm.OpenTheFile(strPath)
-        frm.lstOpenWbks.SelectedItem = strName
-        Fire(frm.lstOpenWbks, "Click")
-        btnRole.PerformClick()
-        Pump()
-        Return strName
-    End Function
-
     ''' <summary>The key column of a library, from its first data row down.</summary>
     Private Shared Function LibraryKeys(ByVal strBook As String, ByVal strSheet As String, ByVal strFirstCell As String) As List(Of String)
         Dim lstKeys As New List(Of String)
