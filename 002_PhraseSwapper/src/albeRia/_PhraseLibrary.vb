@@ -429,7 +429,7 @@ err_trap:
         Next
 
         PublishPhraseListArray = rngCell.Worksheet.Range(rngCell.Address.ToString & ":" & _
-        rngCell.Offset(intColumnLimit, UBound(varList, 2)).Address.ToString)
+        rngCell.Offset(UBound(varList, 2), intColumnLimit).Address.ToString)
 
 exit_function:
         On Error Resume Next
