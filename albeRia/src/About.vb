@@ -27,7 +27,6 @@ Public NotInheritable Class About
     End Sub
     Private Sub About_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim bIsReg As Boolean = False
         ' Set the title of the form.
         Dim ApplicationTitle As String
         If My.Application.Info.Title <> "" Then
@@ -107,7 +106,7 @@ Public NotInheritable Class About
         If mtb.Name.Length = 0 Then Exit Sub
         ' Reads the part number from the last character of the box name, so each box name must end
         ' in its digit 1 to 5.
-        Select Case Convert.ToInt32(mtb.Name.ToString.Substring(mtb.Name.ToString.Length - 1, 1))
+        Select Case Convert.ToInt32(mtb.Name.Substring(mtb.Name.Length - 1, 1))
             Case 1
                 If tbxPart1.Text.Trim.Length >= 5 Then tbxPart2.Focus()
             Case 2
