@@ -128,9 +128,9 @@ Namespace albeRia
 
             End Get
             Set(ByVal value As String)
-                ' Only an empty name is ignored and the old name kept: "Arial" (5) and "Tahoma" (6)
-                ' are both taken. A Nothing value raises a NullReferenceException at the length
-                ' check. Whether the family is installed is not checked.
+                ' An empty name is ignored and the old name kept. A Nothing value raises a
+                ' NullReferenceException at the length check. Whether the family is installed is
+                ' not checked.
                 If value.Length > 0 Then strFontName = value
 
             End Set
@@ -249,7 +249,6 @@ Namespace albeRia
                                  ByVal recBackgnd As Rectangle,
                                  Optional ByVal boolTransparentBackground As Boolean = True)
 
-            Dim clrTemp As Color = clrMain
             ' Nothing is painted only when the frame is hidden and skins are off (True, False);
             ' every other pair fills the background. Any exception in here, such as the gradient
             ' brush rejecting a zero-width or zero-height rectangle, is caught and the rest of the
@@ -541,10 +540,9 @@ Namespace albeRia
         Friend Sub _HandlePaint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles oPanel.Paint
 
             Dim gpUs As Graphics = e.Graphics
-            Dim strWorkingName As String = oPanel.Name.ToString
             ' The client rectangle starts at (0,0), matching the panel's own Graphics, whatever
             ' the panel's position in its parent.
-            Dim recGuage As Rectangle = oPanel.ClientRectangle
+            Dim recTarget As Rectangle = oPanel.ClientRectangle
 
             'Paint the background if required
             If Not boolNoFrame Or boolDoSkins Then 'A rare but used option for no-background shapes
@@ -592,21 +590,21 @@ Namespace albeRia
                 ' with fully transparent ones instead of leaving them, and the path fill below
                 ' overwrites instead of blending.
                 If clrTranslucent = Color.Transparent Then
-                    gpUs.FillRectangle(Brushes.Transparent, recGuage)
+                    gpUs.FillRectangle(Brushes.Transparent, recTarget)
                 Else
                     gpUs.Clear(clrTranslucent)
                 End If
 
                 '-------------------------------------------------------------------------
 
-                Dim pth As GraphicsPath = oUtility.RoundRectPath(recGuage, intCornerTL, intCornerTR, intCornerBR, intCornerBL)
+                Dim pth As GraphicsPath = oUtility.RoundRectPath(recTarget, intCornerTL, intCornerTR, intCornerBR, intCornerBL)
 
                 ' The gradient brush throws on a zero-width or zero-height client rectangle. There
                 ' is no Catch here, so the exception leaves the Paint handler.
                 If boolDoSkins Then 'If we want a nice little background...
 
                     Dim gpBrush As LinearGradientBrush
-                    gpBrush = New LinearGradientBrush(recGuage, clrMain, clrHighlight, LinearGradientMode.Vertical)
+                    gpBrush = New LinearGradientBrush(recTarget, clrMain, clrHighlight, LinearGradientMode.Vertical)
 
                     gpUs.FillPath(gpBrush, pth) 'background - if size-modified, work here
                     gpBrush.Dispose()
@@ -887,7 +885,7 @@ Namespace albeRia
 
 
             Dim gpUs As Graphics = e.Graphics
-            Dim recGuage As Rectangle = oLabel.ClientRectangle
+            Dim recTarget As Rectangle = oLabel.ClientRectangle
 
             'Paint the background if required
             If Not boolNoFrame Or boolDoSkins Then 'A rare but used option for no-background shapes
@@ -933,7 +931,7 @@ Namespace albeRia
                 If clrTranslucent = Color.Transparent Then
                     ' No compositing mode is set on this branch, so under the default SourceOver
                     ' this transparent fill changes nothing.
-                    gpUs.FillRectangle(Brushes.Transparent, recGuage)
+                    gpUs.FillRectangle(Brushes.Transparent, recTarget)
                 Else
                     ' Set only in this branch, and it stays in effect for the path fill below,
                     ' which then overwrites instead of blending.
@@ -944,7 +942,7 @@ Namespace albeRia
                 '-------------------------------------------------------------------------
 
 
-                Dim pth As GraphicsPath = oUtility.RoundRectPath(recGuage, intCornerTL, intCornerTR, intCornerBR, intCornerBL)
+                Dim pth As GraphicsPath = oUtility.RoundRectPath(recTarget, intCornerTL, intCornerTR, intCornerBR, intCornerBL)
 
                 ' The text is drawn after this fill so it lies on top, in the label's own Font and
                 ' ForeColor. It is inside the outer If, so with the frame hidden and skins off
@@ -952,7 +950,7 @@ Namespace albeRia
                 If boolDoSkins Then 'If we want a nice little background...
 
                     Dim gpBrush As LinearGradientBrush
-                    gpBrush = New LinearGradientBrush(recGuage, clrMain, clrHighlight, LinearGradientMode.Vertical)
+                    gpBrush = New LinearGradientBrush(recTarget, clrMain, clrHighlight, LinearGradientMode.Vertical)
 
                     gpUs.FillPath(gpBrush, pth) 'background - if size-modified, work here
                     gpBrush.Dispose()
@@ -964,7 +962,7 @@ Namespace albeRia
                 pth.Dispose()
 
                 ' Draw the text onto the label using the text rendering.
-                TextRenderer.DrawText(gpUs, oLabel.Text, oLabel.Font, recGuage, oLabel.ForeColor, Color.Transparent, txtFmt)
+                TextRenderer.DrawText(gpUs, oLabel.Text, oLabel.Font, recTarget, oLabel.ForeColor, Color.Transparent, txtFmt)
 
             End If
 

@@ -28,7 +28,7 @@ Namespace albeRia
         ''' <summary>
         ''' Paint draws only while this is True.
         ''' </summary>
-        Private boolFirstPaint As Boolean = True
+        Private boolDoPaint As Boolean = True
 
         Private boolDoSkins As Boolean = True
         Private boolNoFrame As Boolean = True
@@ -218,7 +218,7 @@ Namespace albeRia
             Dim recTarget As Rectangle = oFrm.ClientRectangle
 
 
-            If boolFirstPaint Then
+            If boolDoPaint Then
 
                 'Paint the background if required
                 If Not boolNoFrame Or boolDoSkins Then 'A rare but used option for no-background shapes

@@ -141,7 +141,6 @@ Public Class lnkGraphics
         Dim oPath As GraphicsPath
         Dim oGraphics As Graphics = e.Graphics
         Dim oRect As Rectangle
-        Dim strLink As String = oLink.Name.ToString()
         oRect = oLink.ClientRectangle
 
         ' Custom painting runs only when a frame is shown or the gradient is on; with a hidden
