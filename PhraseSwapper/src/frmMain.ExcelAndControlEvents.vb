@@ -123,9 +123,7 @@ Partial Public Class frmMain
     Private Sub btnLibrary_Click(ByVal sender As System.Object, _
                                            ByVal e As System.EventArgs) _
                            Handles btnLibrary.Click
-        Dim strWB As String
         On Error Resume Next
-        strWB = lstOpenWbks.SelectedItems(0).ToString()
         wbkLibrary = Nothing 'as for the target: a name that is no longer open leaves no library
 10:     Call GetExcelApp()
 20:     If meltemexApp Is Nothing Then Exit Sub 'Execution halt likely without DoEvents
@@ -133,7 +131,7 @@ Partial Public Class frmMain
 40:     If wbkLibrary Is Nothing Then
 50:         MsgBox(My.Resources.PsMessages.lbl_022, MsgBoxStyle.Critical, "Error")
 60:     Else
-70:         txtPhraseRepos.Text = wbkLibrary.Name.ToString
+70:         txtPhraseRepos.Text = wbkLibrary.Name
 80:     End If
 
 100:    On Error Resume Next
@@ -217,7 +215,7 @@ ErrorProcError:
         ' SelectedIndexChanged handler is not skipped. The full sheet list is loaded first, so the
         ' range's sheet can be found in cbPhraseSht.
         wbkLibrary = oPhrase.Library.LibraryWorkbook 'We are releasing ctsleuExcel's copy of wbkLibrary
-10:     txtPhraseRepos.Text = wbkLibrary.Name.ToString
+10:     txtPhraseRepos.Text = wbkLibrary.Name
 20:     boolUsingNewWorkbook = False
 30:     boolUsingNewSheet = False
 40:     PopulateLibrarySelections("")
@@ -395,7 +393,7 @@ ErrorProcError:
 30:         If wbkLibrary Is Nothing Then
 40:             MsgBox(My.Resources.PsMessages.lbl_022, MsgBoxStyle.Critical, "Error")
 50:         Else
-60:             txtPhraseRepos.Text = wbkLibrary.Name.ToString
+60:             txtPhraseRepos.Text = wbkLibrary.Name
 70:         End If
 80:     End If
 
@@ -539,7 +537,7 @@ ErrorProcError:
 50:         If cbRange.SelectedIndex > 0 And Not wbkLibrary Is Nothing Then
                 'this came about because the selected index gets fired whenever a combo gets data
 60:             rngTemp = meltemexCopyright.GetNameRange(wbkLibrary, cbRange.Items(cbRange.SelectedIndex).ToString)
-70:             If Not rngTemp Is Nothing Then strDestSheet = rngTemp.Worksheet.Name.ToString
+70:             If Not rngTemp Is Nothing Then strDestSheet = rngTemp.Worksheet.Name
 
 80:             ReDim Preserve strComboSelection(cbPhraseSht.Items.Count - 1)
 90:             cbPhraseSht.Items.CopyTo(strComboSelection, 0)
@@ -624,15 +622,14 @@ ErrorProcError:
     Private Sub txtPhraseRepos_DragDrop(ByVal sender As Object, _
                                   ByVal e As System.Windows.Forms.DragEventArgs) _
                           Handles txtPhraseRepos.DragDrop
-        Dim strCodeFiles() As String
+        Dim strDroppedFiles() As String
         Dim strPhrasereposFilename As String
         Dim intFile As Integer 'index for cycling thru filtered drop list
 
         Try
             '*got to make the window the top one
             Call PutThisOnTop()
-            'returns string.empty if not a code file or directory containing those we seek
-            'also puts file path to clipboard 
+            'returns string.empty if no dropped Excel file opens
             strPhrasereposFilename = eUtility.GetFileDrop(e, oPhrase.NoMacros, _
                                                           xlExistingWindowState, _
                                                           lblStatus, pbarProgress)
@@ -649,13 +646,13 @@ ErrorProcError:
 
             If e.Data.GetDataPresent(DataFormats.FileDrop) Then
                 'it is one or more files
-                strCodeFiles = DirectCast(e.Data.GetData(DataFormats.FileDrop), String())
+                strDroppedFiles = DirectCast(e.Data.GetData(DataFormats.FileDrop), String())
                 ' Every non-empty dropped path goes into the recent-files list, not only the one
                 ' loaded.
-                If strCodeFiles.Length > 0 Then
-                    'there is at least one code file dropped
-                    For intFile = 0 To strCodeFiles.GetUpperBound(0)
-                        If strCodeFiles(intFile).Length > 0 Then MruListedExcel.Add(strCodeFiles(intFile))
+                If strDroppedFiles.Length > 0 Then
+                    'there is at least one Excel file dropped
+                    For intFile = 0 To strDroppedFiles.GetUpperBound(0)
+                        If strDroppedFiles(intFile).Length > 0 Then MruListedExcel.Add(strDroppedFiles(intFile))
                     Next
 
                 End If
@@ -671,20 +668,19 @@ ErrorProcError:
     Private Sub txtPhraseRepos_DragEnter(ByVal sender As Object, _
                                   ByVal e As System.Windows.Forms.DragEventArgs) _
                           Handles txtPhraseRepos.DragEnter
-        Dim strCodeFiles() As String  'dummy
+        Dim strDroppedFiles() As String
 
-        strCodeFiles = Nothing
+        strDroppedFiles = Nothing
         Try
             If e.Data.GetDataPresent(DataFormats.FileDrop) Then
                 'as far as I can tell, an array of file paths can be processed one at a time
-                'just using the first one for now
-                strCodeFiles = DirectCast(e.Data.GetData(DataFormats.FileDrop), String())
+                strDroppedFiles = DirectCast(e.Data.GetData(DataFormats.FileDrop), String())
             Else 'this works in any case for a single file path
                 If e.Data.GetDataPresent(DataFormats.StringFormat) Then
                     ' ReDim Preserve on a Nothing array creates a one-element array to hold the
                     ' single path.
-                    ReDim Preserve strCodeFiles(0)
-                    strCodeFiles(0) = CType(e.Data.GetData(DataFormats.StringFormat), String)
+                    ReDim Preserve strDroppedFiles(0)
+                    strDroppedFiles(0) = CType(e.Data.GetData(DataFormats.StringFormat), String)
                 End If
             End If
 
@@ -693,7 +689,7 @@ ErrorProcError:
         Finally
             ' The Finally block runs even if reading the drag data threw. Unless the check passes,
             ' Effect keeps its default and the drop is refused.
-            If oUtility.StringEndsLike(My.Resources.PsMessages.CodeCk_001, strCodeFiles, 6) Then e.Effect = DragDropEffects.Link
+            If oUtility.StringEndsLike(My.Resources.PsMessages.CodeCk_001, strDroppedFiles, meltemexUtility.ComparisonModes.ssEndsWith) Then e.Effect = DragDropEffects.Link
         End Try
 
     End Sub
@@ -724,15 +720,14 @@ ErrorProcError:
     Private Sub txtTarget_DragDrop(ByVal sender As Object, _
                                   ByVal e As System.Windows.Forms.DragEventArgs) _
                           Handles txtTarget.DragDrop
-        Dim strCodeFiles() As String
+        Dim strDroppedFiles() As String
         Dim strFilename As String
         Dim intFile As Integer 'index for cycling thru filtered drop list
 
         Try
             '*got to make the window the top one
             Call PutThisOnTop()
-            'returns string.empty if not a code file or directory containing those we seek
-            'also puts file path to clipboard 
+            'returns string.empty if no dropped Excel file opens
             strFilename = eUtility.GetFileDrop(e, oPhrase.NoMacros, _
                                                xlExistingWindowState, _
                                                lblStatus, pbarProgress)
@@ -746,11 +741,11 @@ ErrorProcError:
 
             If e.Data.GetDataPresent(DataFormats.FileDrop) Then
                 'it is one or more files
-                strCodeFiles = DirectCast(e.Data.GetData(DataFormats.FileDrop), String())
-                If strCodeFiles.Length > 0 Then
-                    'there is at least one code file dropped
-                    For intFile = 0 To strCodeFiles.GetUpperBound(0)
-                        If strCodeFiles(intFile).Length > 0 Then MruListedExcel.Add(strCodeFiles(intFile))
+                strDroppedFiles = DirectCast(e.Data.GetData(DataFormats.FileDrop), String())
+                If strDroppedFiles.Length > 0 Then
+                    'there is at least one Excel file dropped
+                    For intFile = 0 To strDroppedFiles.GetUpperBound(0)
+                        If strDroppedFiles(intFile).Length > 0 Then MruListedExcel.Add(strDroppedFiles(intFile))
                     Next
 
                 End If
@@ -766,18 +761,17 @@ ErrorProcError:
     Private Sub txtTarget_DragEnter(ByVal sender As Object, _
                                   ByVal e As System.Windows.Forms.DragEventArgs) _
                           Handles txtTarget.DragEnter
-        Dim strCodeFiles() As String  'dummy
+        Dim strDroppedFiles() As String
 
-        strCodeFiles = Nothing
+        strDroppedFiles = Nothing
         Try
             If e.Data.GetDataPresent(DataFormats.FileDrop) Then
                 'as far as I can tell, an array of file paths can be processed one at a time
-                'just using the first one for now
-                strCodeFiles = DirectCast(e.Data.GetData(DataFormats.FileDrop), String())
+                strDroppedFiles = DirectCast(e.Data.GetData(DataFormats.FileDrop), String())
             Else 'this works in any case for a single file path
                 If e.Data.GetDataPresent(DataFormats.StringFormat) Then
-                    ReDim Preserve strCodeFiles(0)
-                    strCodeFiles(0) = CType(e.Data.GetData(DataFormats.StringFormat), String)
+                    ReDim Preserve strDroppedFiles(0)
+                    strDroppedFiles(0) = CType(e.Data.GetData(DataFormats.StringFormat), String)
                 End If
             End If
 
@@ -785,7 +779,7 @@ ErrorProcError:
             'do nothing
         Finally
             ' Same acceptance check as for the library box. Link is the only effect ever offered.
-            If oUtility.StringEndsLike(My.Resources.PsMessages.CodeCk_001, strCodeFiles, 6) Then e.Effect = DragDropEffects.Link
+            If oUtility.StringEndsLike(My.Resources.PsMessages.CodeCk_001, strDroppedFiles, meltemexUtility.ComparisonModes.ssEndsWith) Then e.Effect = DragDropEffects.Link
         End Try
 
     End Sub

@@ -227,8 +227,7 @@ L1:
         Dim strFiles() As String
         Try
             PutThisOnTop()
-            Dim strFirstFile As String
-            strFirstFile = eUtility.GetFileDrop(e, Me.oPhrase.NoMacros, Me.xlExistingWindowState, lblStatus, pbarProgress)
+            eUtility.GetFileDrop(e, Me.oPhrase.NoMacros, Me.xlExistingWindowState, lblStatus, pbarProgress)
             UpdateSelectBoxes(Nothing)
             ' Brings the form forward again after the drop is handled and the lists are refreshed.
             PutThisOnTop()
@@ -273,7 +272,7 @@ L1:
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then strFiles = e.Data.GetData(DataFormats.FileDrop)
         ' strFiles stays Nothing for data that is not a file drop. The Link effect is set only
         ' when StringEndsLike passes; otherwise the effect is left unchanged.
-        If oUtility.StringEndsLike(My.Resources.PsMessages.CodeCk_001, strFiles, 6) = True Then e.Effect = DragDropEffects.Link
+        If oUtility.StringEndsLike(My.Resources.PsMessages.CodeCk_001, strFiles, meltemexUtility.ComparisonModes.ssEndsWith) = True Then e.Effect = DragDropEffects.Link
     End Sub
 
 
@@ -289,7 +288,7 @@ L1:
     Private Sub lstOpenWbks_MouseUp(sender As Object, e As MouseEventArgs) Handles lstOpenWbks.MouseUp
         ' Clearing the box on release stops a later move from starting a drag.
         dragBoxFromMouseDown = Rectangle.Empty
-        intOpenWbkIndexDrag = -1
+        intOpenWbkIndexDrag = ListBox.NoMatches
     End Sub
     Private Sub lstOpenWbks_MouseMove(sender As Object, e As MouseEventArgs) Handles lstOpenWbks.MouseMove
         If ((e.Button And MouseButtons.Left) = MouseButtons.Left) Then
@@ -300,7 +299,7 @@ L1:
                 ' Proceed with the drag and drop, passing in the list item.
                 screenOffset = SystemInformation.WorkingArea.Location
 
-                Dim dropEffect As DragDropEffects = Me.lstOpenWbks. _
+                Me.lstOpenWbks. _
                     DoDragDrop(Me.lstOpenWbks.Items(Me.intOpenWbkIndexDrag), _
                     DragDropEffects.Move Or DragDropEffects.Copy Or DragDropEffects.Link Or DragDropEffects.Scroll)
 
@@ -405,7 +404,7 @@ L1:
 
         wbkLibrary = OpenTheFile(e.Filename)
         If wbkLibrary IsNot Nothing Then
-            txtPhraseRepos.Text = wbkLibrary.Name.ToString
+            txtPhraseRepos.Text = wbkLibrary.Name
         Else
             ' Unlike the target list, a library that fails to open is reported here.
             MsgBox(My.Resources.PsMessages.lbl_022, MsgBoxStyle.Critical, "Error")
@@ -547,18 +546,17 @@ L1:
     End Sub
     Private Sub bac_Worker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bac_Worker.RunWorkerCompleted
         ' Reading e.Result throws when DoWork raised an exception or the run was cancelled. Resume
-        ' Next leaves boolToSec False in those cases, and cleanup still runs.
+        ' Next leaves boolSuccess False in those cases, and cleanup still runs.
         On Error Resume Next
-        Dim boolToSec As Boolean = False
-        boolToSec = Convert.ToBoolean(e.Result)
-        DoCleanupAfterWork(boolToSec)
+        Dim boolSuccess As Boolean = False
+        boolSuccess = Convert.ToBoolean(e.Result)
+        DoCleanupAfterWork(boolSuccess)
     End Sub
 
     Private Sub btn_Interrupt_Click(sender As Object, e As System.EventArgs) Handles btn_Interrupt.Click
         ' CancelAsync only sets CancellationPending. ExecuteSwap has to check it, and the run
         ' still finishes through RunWorkerCompleted, which restores the buttons.
         Me.bac_Worker.CancelAsync()
-        Dim boolProcess As Boolean = False
         Me.lblStatus.Text = "Cancelling..."
     End Sub
 
@@ -576,21 +574,21 @@ L1:
     End Sub
 
     Private Sub DoCleanupAfterWork(boolSuccess As Boolean)
-        Dim boolSheetUsed As Boolean = False
-        Dim strWithSheet, strImpactedClause As String
+        Dim boolHasLibrary As Boolean = False
+        Dim strTimeClause, strImpactedClause As String
         Dim intImpactedCount As Integer
-        strWithSheet = My.Resources.PsMessages.lbl_056
+        strTimeClause = My.Resources.PsMessages.lbl_056
         strImpactedClause = My.Resources.PsMessages.lbl_063
         intImpactedCount = oPhrase.PhrasesFound
         btn_Interrupt.Visible = False
         btnCancel.Visible = True
         ' Swap needs both a loaded library workbook and a target. Acquire needs only the target.
-        boolSheetUsed = oPhrase.Library IsNot Nothing AndAlso oPhrase.Library.LibraryWorkbook IsNot Nothing
+        boolHasLibrary = oPhrase.Library IsNot Nothing AndAlso oPhrase.Library.LibraryWorkbook IsNot Nothing
         Me.btnAcquire.Enabled = Me.wbkTarget IsNot Nothing
-        Me.btnSwap.Enabled = boolSheetUsed AndAlso Me.btnAcquire.Enabled
+        Me.btnSwap.Enabled = boolHasLibrary AndAlso Me.btnAcquire.Enabled
         ' In swap mode the status reports swaps made. Otherwise it reports phrases found.
         If oPhrase.DoSwap Then
-            strWithSheet = My.Resources.PsMessages.lbl_057
+            strTimeClause = My.Resources.PsMessages.lbl_057
             strImpactedClause = My.Resources.PsMessages.lbl_080
             intImpactedCount = oPhrase.SwapsMade
         End If
@@ -601,7 +599,7 @@ L1:
         If boolSuccess Then
             ' Elapsed time is in whole seconds: a start at 10:00:05 and an end at 10:01:07 show
             ' 62.
-            Me.lblStatus.Text = strWithSheet & DateDiff(DateInterval.Second, oPhrase.StartedTime, oPhrase.EndedTime) & " | " & strImpactedClause & intImpactedCount & " | " & My.Resources.PsMessages.lbl_004 & oPhrase.LocationsSearched
+            Me.lblStatus.Text = strTimeClause & DateDiff(DateInterval.Second, oPhrase.StartedTime, oPhrase.EndedTime) & " | " & strImpactedClause & intImpactedCount & " | " & My.Resources.PsMessages.lbl_004 & oPhrase.LocationsSearched
         ElseIf oPhrase.DoSwap Then
             Me.lblStatus.Text = My.Resources.PsMessages.lbl_049
         Else
