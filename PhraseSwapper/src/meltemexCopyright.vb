@@ -112,7 +112,7 @@ Module meltemexCopyright
             ' usrCalculation is only zero when PrepRunLong has not run in this session, since
             ' PrepRunLong sets it before touching Excel. A fixed mode is then written instead of
             ' zero.
-            If usrCalculation = 0 Then usrCalculation = -4105
+            If usrCalculation = 0 Then usrCalculation = Microsoft.Office.Interop.Excel.XlCalculation.xlCalculationAutomatic
             ' From here usrStatusBar is always True, so the status bar is always shown after this
             ' call, whatever PrepRunLong saved.
             If usrStatusBar = False Then usrStatusBar = True    ' Have seen usrStatusBar crash instance on the equals side
@@ -215,15 +215,10 @@ JumpFailedCall:
                                      intMaxDRCols As Integer, _
                                      Optional boolNoFormulasAllowed As Boolean = True) As Boolean
 
-        Dim intMaxRows As Integer = intMaxDRRows
-        Dim intMaxCols As Integer = intMaxDRCols
-
         MaxAreaExceeded = False
         '
         '   Determine why data range is being checked at this time by adding functions here.
         '
-        Dim boolUseSampleRange As Boolean = False
-
         ' Each call tests a rectangle from curCell to a corner intMaxDRRows by intMaxDRCols away.
         ' The four sign pairs cover the four directions, and the first True ends the checks.
         MaxAreaExceeded = OffsetRangeCheckExceeded(curCell, intMaxDRRows, intMaxDRCols, boolNoFormulasAllowed)
@@ -245,8 +240,7 @@ JumpFailedCall:
         '
         '   Return value:
         '
-        boolUseSampleRange = MaxAreaExceeded
-        Return boolUseSampleRange
+        Return MaxAreaExceeded
 
     End Function
     '
@@ -263,8 +257,8 @@ JumpFailedCall:
         ' or holds at most intMaxNoBlankInRegion constants or, with boolNoFormulasAllowed, at most
         ' that many formulas. A corner outside the sheet, or any other Excel error, gives False.
         Dim intBlanksInGrp As Integer = 0
+        Dim intConstantsInGrp As Integer = 0
         Dim intFormulasInGrp As Integer = 0
-        Dim intBoxCells As Integer = 0
         Dim intCellsInGrp As Integer = 0
         Dim intMaxRows As Integer
         Dim intMaxCols As Integer
@@ -305,10 +299,10 @@ JumpFailedCall:
                                     '
                                     '   Not contiguous (desired) if any non-numeric constants are found
                                     '
-                                    intFormulasInGrp = oRange.SpecialCells(Microsoft.Office.Interop.Excel.XlCellType.xlCellTypeConstants).Cells.Count
+                                    intConstantsInGrp = oRange.SpecialCells(Microsoft.Office.Interop.Excel.XlCellType.xlCellTypeConstants).Cells.Count
                                     ' xlCellTypeConstants counts text and numbers alike; formulas
                                     ' are not included.
-                                    boolReturn = (intFormulasInGrp <= intMaxNoBlankInRegion)
+                                    boolReturn = (intConstantsInGrp <= intMaxNoBlankInRegion)
                                 End If
                             End If
                         Catch ex As Exception
@@ -321,12 +315,12 @@ JumpFailedCall:
                                 '
                                 Try
                                     If oRange IsNot Nothing Then
-                                        intBoxCells = oRange.SpecialCells(-4123).Cells.Count
+                                        intFormulasInGrp = oRange.SpecialCells(Microsoft.Office.Interop.Excel.XlCellType.xlCellTypeFormulas).Cells.Count
                                     End If
                                 Catch ex As Exception
                                     '   Fail silently
                                 End Try
-                                If oRange IsNot Nothing Then boolReturn = (intBoxCells <= intMaxNoBlankInRegion)
+                                If oRange IsNot Nothing Then boolReturn = (intFormulasInGrp <= intMaxNoBlankInRegion)
                             End If
                         End If          '   if no formulas allowed
                     End If
@@ -374,8 +368,8 @@ JumpFailedCall:
         '   Syntax to determine range with data could be simplified but left to intere as is for instruction.
         '   ( Max contiguous row/col range specified on command line can make this operation obselete )
         '
-        Dim intUsedRows As Integer = curCell.End(-4121).Row - curCell.Row           '   xlDirection.xlDown = -4121 (xlDown)
-        Dim intUsedCols As Integer = curCell.End(-4161).Column - curCell.Column     '   xlDirection.xlToRight = -4161
+        Dim intUsedRows As Integer = curCell.End(Microsoft.Office.Interop.Excel.XlDirection.xlDown).Row - curCell.Row
+        Dim intUsedCols As Integer = curCell.End(Microsoft.Office.Interop.Excel.XlDirection.xlToRight).Column - curCell.Column
         Dim oCellarbit As Microsoft.Office.Interop.Excel.Range = curCell.Worksheet.Range(curCell, curCell.Offset(intUsedRows, intUsedCols))
         Dim intBiggestCompliedRowOffset As Integer = intUsedRows
         Dim intBiggestCompliedColOffset As Integer = intUsedCols
@@ -409,7 +403,7 @@ JumpFailedCall:
         If boolNoFormulas Then
             Try
                 ' Same rule for formula cells, applied on top of the limits left by constants.
-                For Each oRngFailedCell In oCellarbit.SpecialCells(-4123)           '   xlCellTypeFormulas = -4123
+                For Each oRngFailedCell In oCellarbit.SpecialCells(Microsoft.Office.Interop.Excel.XlCellType.xlCellTypeFormulas)
                     intFailedRowOffset = oRngFailedCell.Row - curCell.Row
                     intFailedColOffset = oRngFailedCell.Column - curCell.Column
                     If intFailedRowOffset < intBiggestCompliedRowOffset Then
@@ -460,7 +454,7 @@ JumpFailedCall:
         '
         '   Formula in a named range errors when referring to range address
         '
-        Dim strRefCheck As String = nmTarget.RefersToRange.Address(ReferenceStyle:=1)
+        Dim strRefCheck As String = nmTarget.RefersToRange.Address(ReferenceStyle:=Microsoft.Office.Interop.Excel.XlReferenceStyle.xlA1)
         IsNamedFormula = (Err.Number <> 0)
 
 JumpCalc:
@@ -735,7 +729,7 @@ JumpFail:
         Dim intCurrentIndex As Integer
         Dim intArrayIndex As Integer
         Dim intSortIndex As Integer
-        Dim intLastSortedIndex As Integer
+        Dim intLowerIndex As Integer
         Dim intUpperIndex As Integer
         Dim varSortedArray() As String
         Dim intSortedArray() As Integer
@@ -753,7 +747,7 @@ JumpFail:
                 intDimension = intDimension - 1
             End While
 
-            intLastSortedIndex = LBound(varArray, intDimension)
+            intLowerIndex = LBound(varArray, intDimension)
             intUpperIndex = UBound(varArray, intDimension)
             ' Sized from the upper bound, which fits zero-based arrays; an empty array gives an
             ' empty result.
@@ -762,12 +756,12 @@ JumpFail:
             '
             '   Sort array indexes
             '
-            If intUpperIndex = intLastSortedIndex Then
-                varSortedArray(intLastSortedIndex) = varArray(intLastSortedIndex)
+            If intUpperIndex = intLowerIndex Then
+                varSortedArray(intLowerIndex) = varArray(intLowerIndex)
             Else
-                For intCurrentIndex = intLastSortedIndex To intUpperIndex
+                For intCurrentIndex = intLowerIndex To intUpperIndex
                     boolAdded = False
-                    For intSortIndex = intLastSortedIndex To intCurrentIndex
+                    For intSortIndex = intLowerIndex To intCurrentIndex
                         ' Insertion sort over indexes. The strict < keeps equal strings in input
                         ' order, and under Option Compare Text the comparison ignores case. Input
                         ' b, a, c gives indexes 1, 0, 2.
@@ -790,11 +784,11 @@ JumpFail:
                 If boolDescending Then
                     ' Descending reads the ascending order backwards, so equal strings also come
                     ' out reversed.
-                    For intArrayIndex = intUpperIndex To intLastSortedIndex Step -1
+                    For intArrayIndex = intUpperIndex To intLowerIndex Step -1
                         varSortedArray(intUpperIndex - intArrayIndex) = varArray(intSortedArray(intArrayIndex))
                     Next
                 Else
-                    For intArrayIndex = intLastSortedIndex To intUpperIndex
+                    For intArrayIndex = intLowerIndex To intUpperIndex
                         varSortedArray(intArrayIndex) = varArray(intSortedArray(intArrayIndex))
                     Next
                 End If
@@ -908,7 +902,7 @@ JumpFail:
         Dim oWBFound As Microsoft.Office.Interop.Excel.Workbook
         Dim boolAlreadyOpen As Boolean
         Dim oRefOpen As Microsoft.Office.Interop.Excel.Workbook = Nothing
-        Dim strFormerMacroState As Microsoft.Office.Core.MsoAutomationSecurity
+        Dim eFormerMacroState As Microsoft.Office.Core.MsoAutomationSecurity
         Dim boolWasEventsEnabled As Boolean = True
         Dim strOpenName As String = ""
 
@@ -943,17 +937,17 @@ JumpFail:
                     If Not meltemexXLApp.Workbooks Is Nothing Then
                         ' Security and event settings are saved before the open and put back after
                         ' it.
-                        strFormerMacroState = meltemexXLApp.AutomationSecurity
+                        eFormerMacroState = meltemexXLApp.AutomationSecurity
                         boolWasEventsEnabled = meltemexXLApp.EnableEvents
                         meltemexXLApp.EnableEvents = Not boolSuppressEventsOnOpen
                         ' When macros are forced off, the restore below is skipped, and
                         ' AutomationSecurity keeps the forced value after return.
-                        If boolForceMacrosOff Then meltemexXLApp.AutomationSecurity = 3
+                        If boolForceMacrosOff Then meltemexXLApp.AutomationSecurity = Microsoft.Office.Core.MsoAutomationSecurity.msoAutomationSecurityForceDisable
                         oRefOpen = meltemexXLApp.Workbooks.Open(strFullName)
                         meltemexXLApp.ActiveCell.Activate()                        '   prevent reopening error if events were not disabled on open
                         meltemexXLApp.EnableEvents = boolWasEventsEnabled
                         If Not boolForceMacrosOff Then
-                            If boolSecurityRestore Then meltemexXLApp.AutomationSecurity = strFormerMacroState
+                            If boolSecurityRestore Then meltemexXLApp.AutomationSecurity = eFormerMacroState
                         End If
                     End If
                 End If
