@@ -102,13 +102,13 @@ End If
  
  Public Function MakeArrUnique(ByVal arrTarget(,) As String, Optional ByVal iVariableDimension As Integer = 0, Optional ByVal intPrincipalKey As Integer = 0) As String(,)
 Dim intCounta As Integer, boolPresent As Boolean, boolAllFound As Boolean, boolDiffFound As Boolean
-Dim intCounterb As Integer, intCounterc As Integer, intCounter As Integer, intComboCt As Integer, intResultUpperBound As Integer
+Dim intCounterb As Integer, intCounterc As Integer, intCounter As Integer, intComboCt As Integer, intOtherDimension As Integer
 Dim strLookFor As String
 Dim strResult(,) As String = Nothing
 Dim strCompare() As String = Nothing
 'Make a Single Dimension by "Searching"; if unique, add to array until return array is expanded
-intResultUpperBound = 1
-If iVariableDimension > 0 Then intResultUpperBound = 0
+intOtherDimension = 1
+If iVariableDimension > 0 Then intOtherDimension = 0
 ' The key index is clamped to 0 or 1 whatever value is passed.
 If intPrincipalKey > 1 Then intPrincipalKey = 1
 If intPrincipalKey < 0 Then intPrincipalKey = 0
@@ -118,7 +118,7 @@ Select Case iVariableDimension
  ' Rows are records and columns are fields here. The result is sized to the full input and trimmed
  ' after the loop, because ReDim Preserve can only change the last dimension and the record count
  ' is the first one.
- ReDim strResult(arrTarget.GetUpperBound(iVariableDimension),arrTarget.GetUpperBound(intResultUpperBound))
+ ReDim strResult(arrTarget.GetUpperBound(iVariableDimension),arrTarget.GetUpperBound(intOtherDimension))
  System.Array.Resize(strCompare, arrTarget.GetLength(iVariableDimension))
  For intCounta = 0 To arrTarget.GetUpperBound(iVariableDimension)
 intCounterb = 0
@@ -135,7 +135,7 @@ boolPresent = strLookFor.Length > 0 'only care if term sought has contents
  While intCounterb >= 0 AndAlso boolPresent AndAlso strLookFor.Length > 0 AndAlso intComboCt < 100 'test for full match with all other columns
  boolAllFound = True
  boolDiffFound = False
- For intCounterc = 0 To arrTarget.GetUpperBound(intResultUpperBound)
+ For intCounterc = 0 To arrTarget.GetUpperBound(intOtherDimension)
  'trigger the uniqueness condition if purportedly unique term is matching another
 If String.Compare(arrTarget(intCounta,intCounterc),strResult(intCounterb,intCounterc)) <> 0 Then
 boolAllFound = False
@@ -154,7 +154,7 @@ End While
 'on discovery of unique term
 If boolPresent Then
  strCompare(intCounter) = arrTarget(intCounta,intPrincipalKey)
- For intCounterc = 0 To arrTarget.GetUpperBound(intResultUpperBound)
+ For intCounterc = 0 To arrTarget.GetUpperBound(intOtherDimension)
 'make corresponding return array entry
   strResult(intCounter,intCounterc) = arrTarget(intCounta,intCounterc)
 Next intCounterc
@@ -169,9 +169,9 @@ intCounter += 1
   If intCounter >= 0 Then
  ' intCounter is now the index of the last kept record. If no record was kept, the untrimmed array
  ' of input size is returned.
- Dim strTrimmed(intCounter,strResult.GetUpperBound(intResultUpperBound)) As String
+ Dim strTrimmed(intCounter,strResult.GetUpperBound(intOtherDimension)) As String
  For intCounta = 0 To intCounter
-  For intCounterc = 0 To strResult.GetUpperBound(intResultUpperBound)
+  For intCounterc = 0 To strResult.GetUpperBound(intOtherDimension)
    strTrimmed(intCounta,intCounterc) = strResult(intCounta,intCounterc)
   Next intCounterc
  Next intCounta
@@ -180,7 +180,7 @@ End If
 Case Else 'search[1] but expand[0]
 'Makes a single column Array like the other case, but searches columns rather than rows to expand
 intCounter = 0 'resize the function output before exiting on completion
- ReDim strResult(arrTarget.GetUpperBound(intResultUpperBound),arrTarget.GetUpperBound(iVariableDimension))
+ ReDim strResult(arrTarget.GetUpperBound(intOtherDimension),arrTarget.GetUpperBound(iVariableDimension))
  System.Array.Resize(strCompare, arrTarget.GetLength(iVariableDimension))
 'Generates the output array
  For intCounta = 0 To arrTarget.GetUpperBound(iVariableDimension)
@@ -195,7 +195,7 @@ boolPresent = strLookFor.Length > 0 'only care if term sought has contents
  While intCounterb >= 0 AndAlso boolPresent AndAlso strLookFor.Length > 0 AndAlso intComboCt < 100 'test for full match with all other columns
  boolAllFound = True
  boolDiffFound = False
- For intCounterc = 0 To arrTarget.GetUpperBound(intResultUpperBound)
+ For intCounterc = 0 To arrTarget.GetUpperBound(intOtherDimension)
  'trigger the uniqueness condition if purportedly unique term is matching another
 If String.Compare(arrTarget(intCounterc,intCounta),strResult(intCounterc,intCounterb)) <> 0 Then
 boolAllFound = False
@@ -214,7 +214,7 @@ End While
 'on discovery of unique term
 If boolPresent Then
  strCompare(intCounter) = arrTarget(intPrincipalKey,intCounta)
- For intCounterc = 0 To arrTarget.GetUpperBound(intResultUpperBound)
+ For intCounterc = 0 To arrTarget.GetUpperBound(intOtherDimension)
 'make corresponding return array entry
   strResult(intCounterc,intCounter) = arrTarget(intCounterc,intCounta)
 Next intCounterc
@@ -229,32 +229,32 @@ intCounter += 1
 If intCounter >= 0 Then
  ' In this orientation records run along the last dimension, so ReDim Preserve can trim them in
  ' place, unlike the row case above.
- ReDim Preserve strResult(strResult.GetUpperBound(intResultUpperBound),intCounter)
+ ReDim Preserve strResult(strResult.GetUpperBound(intOtherDimension),intCounter)
 End If
 End Select
 Return strResult
 End Function
 
-Public Function MergeArr(ByVal intMergeTo(,) As String, ByVal intMergeFrom(,) As String, Optional ByVal boolUnique As Boolean = False,  Optional ByVal iVariableDimension As Integer = 0, Optional ByVal intPrincipalKey As Integer = 0) As String(,)
-Dim intCounta As Integer, intCounterb As Integer, intResultUB As Integer, intRowAfter As Integer, intColAfter As Integer
+Public Function MergeArr(ByVal strMergeTo(,) As String, ByVal strMergeFrom(,) As String, Optional ByVal boolUnique As Boolean = False,  Optional ByVal iVariableDimension As Integer = 0, Optional ByVal intPrincipalKey As Integer = 0) As String(,)
+Dim intCounta As Integer, intCounterb As Integer, intOtherDimension As Integer, intRowAfter As Integer, intColAfter As Integer
 Dim strWorking(,) As String = Nothing, strFrom(,) As String = Nothing
-Dim strTo(,) As String = Nothing, strR() As String = Nothing
+Dim strTo(,) As String = Nothing
 'Merges arrays: both are two demensional: so how many manifests may change
-intResultUB = 1
+intOtherDimension = 1
 'If no values in To, the merger is simply the From array
-If intMergeTo Is Nothing OrElse intMergeTo.Length = 0 Then
- intMergeTo = intMergeFrom
- strWorking = intMergeFrom
+If strMergeTo Is Nothing OrElse strMergeTo.Length = 0 Then
+ strMergeTo = strMergeFrom
+ strWorking = strMergeFrom
 Else
 'Set the upper bounds of result manifest
- If iVariableDimension > 0 Then intResultUB = 0
- ' The array longer along iVariableDimension becomes the base; on a tie intMergeFrom is the base.
- If intMergeTo.GetLength(iVariableDimension) > intMergeFrom.GetLength(iVariableDimension) Then
- strTo = intMergeTo
- strFrom = intMergeFrom
+ If iVariableDimension > 0 Then intOtherDimension = 0
+ ' The array longer along iVariableDimension becomes the base; on a tie strMergeFrom is the base.
+ If strMergeTo.GetLength(iVariableDimension) > strMergeFrom.GetLength(iVariableDimension) Then
+ strTo = strMergeTo
+ strFrom = strMergeFrom
  Else
- strTo = intMergeFrom
- strFrom = intMergeTo
+ strTo = strMergeFrom
+ strFrom = strMergeTo
  End If
  strWorking = strTo
 'how many manifests
@@ -263,11 +263,11 @@ Else
   Select Case iVariableDimension
   Case Is = 0 'add a manifest
   ' ReDim Preserve can only change the last dimension, so the base records are copied into a new array.
-  ReDim strWorking(intCounterb,strTo.GetUpperBound(intResultUB))
+  ReDim strWorking(intCounterb,strTo.GetUpperBound(intOtherDimension))
   System.Array.Copy(strTo,strWorking,strTo.Length)
   intRowAfter = strTo.GetLength(0)
   Case Else
-  ReDim Preserve strWorking(strWorking.GetUpperBound(intResultUB),intCounterb) 'add a set of fields
+  ReDim Preserve strWorking(strWorking.GetUpperBound(intOtherDimension),intCounterb) 'add a set of fields
   intColAfter = strTo.GetLength(1)
   End Select
  ' The other array's records go after the base records.
@@ -319,48 +319,48 @@ End Function
 ''' <summary>
 ''' Same rules and example as the Integer overload above.
 ''' </summary>
-Public Function MergeArr(ByVal intMergeTo() As String, ByVal intMergeFrom() As String, Optional ByVal boolUnique As Boolean = False) As String()
+Public Function MergeArr(ByVal strMergeTo() As String, ByVal strMergeFrom() As String, Optional ByVal boolUnique As Boolean = False) As String()
 Dim intResultCtR As Integer
 Dim intIndexTo As Integer  'for keeping track of position of next slot
-Dim intDiffVal As Integer = UBound(intMergeFrom) - LBound(intMergeFrom) + 1
-If intMergeTo Is Nothing OrElse intMergeTo.Length = 0 Then
- intMergeTo = intMergeFrom
+Dim intDiffVal As Integer = UBound(strMergeFrom) - LBound(strMergeFrom) + 1
+If strMergeTo Is Nothing OrElse strMergeTo.Length = 0 Then
+ strMergeTo = strMergeFrom
 Else
- intIndexTo = UBound(intMergeTo)
- ReDim Preserve intMergeTo(UBound(intMergeTo) + intDiffVal)
- For intResultCtR = LBound(intMergeFrom) To UBound(intMergeFrom)
- If (Not boolUnique) OrElse System.Array.IndexOf(intMergeTo,intMergeFrom(intResultCtR),0,intIndexTo + 1) < 0 Then
+ intIndexTo = UBound(strMergeTo)
+ ReDim Preserve strMergeTo(UBound(strMergeTo) + intDiffVal)
+ For intResultCtR = LBound(strMergeFrom) To UBound(strMergeFrom)
+ If (Not boolUnique) OrElse System.Array.IndexOf(strMergeTo,strMergeFrom(intResultCtR),0,intIndexTo + 1) < 0 Then
   intIndexTo += 1
-  intMergeTo(intIndexTo) = intMergeFrom(intResultCtR)
+  strMergeTo(intIndexTo) = strMergeFrom(intResultCtR)
  End If
  Next intResultCtR
- ReDim Preserve intMergeTo(intIndexTo)
+ ReDim Preserve strMergeTo(intIndexTo)
 End If
-Return intMergeTo
+Return strMergeTo
 End Function
 
 ''' <summary>
 ''' Same rules and example as the Integer overload above.
 ''' </summary>
-Public Function MergeArr(ByVal intMergeTo() As Double, ByVal intMergeFrom() As Double, Optional ByVal boolUnique As Boolean = False) As Double()
+Public Function MergeArr(ByVal dblMergeTo() As Double, ByVal dblMergeFrom() As Double, Optional ByVal boolUnique As Boolean = False) As Double()
 Dim intResultCtR As Integer
 Dim intIndexTo As Integer  'for keeping track of position of next slot
-Dim intDiffVal As Integer = UBound(intMergeFrom) - LBound(intMergeFrom) + 1
-If intMergeTo Is Nothing OrElse intMergeTo.Length = 0 Then
- intMergeTo = intMergeFrom
+Dim intDiffVal As Integer = UBound(dblMergeFrom) - LBound(dblMergeFrom) + 1
+If dblMergeTo Is Nothing OrElse dblMergeTo.Length = 0 Then
+ dblMergeTo = dblMergeFrom
 Else
- intIndexTo = UBound(intMergeTo)
- ReDim Preserve intMergeTo(UBound(intMergeTo) + intDiffVal)
- For intResultCtR = LBound(intMergeFrom) To UBound(intMergeFrom)
- If (Not boolUnique) OrElse System.Array.IndexOf(intMergeTo,intMergeFrom(intResultCtR),0,intIndexTo + 1) < 0 Then
+ intIndexTo = UBound(dblMergeTo)
+ ReDim Preserve dblMergeTo(UBound(dblMergeTo) + intDiffVal)
+ For intResultCtR = LBound(dblMergeFrom) To UBound(dblMergeFrom)
+ If (Not boolUnique) OrElse System.Array.IndexOf(dblMergeTo,dblMergeFrom(intResultCtR),0,intIndexTo + 1) < 0 Then
   intIndexTo += 1
-  intMergeTo(intIndexTo) = intMergeFrom(intResultCtR)
+  dblMergeTo(intIndexTo) = dblMergeFrom(intResultCtR)
  End If
  Next intResultCtR
- ReDim Preserve intMergeTo(intIndexTo)
+ ReDim Preserve dblMergeTo(intIndexTo)
 End If
  
-Return intMergeTo
+Return dblMergeTo
 End Function
 
 ''' <summary>
@@ -416,7 +416,7 @@ lstTarget.Sorted = true
 lstTarget.Items.Clear()
 ' Nothing, or a single element that is Nothing or empty, counts as no items; the list is still
 ' cleared.
-NoList = ((varItems Is Nothing) OrElse (varItems.Length = 1 AndAlso (varItems(0) Is Nothing OrElse (varItems(0).ToString.Length < 1))))
+NoList = ((varItems Is Nothing) OrElse (varItems.Length = 1 AndAlso (varItems(0) Is Nothing OrElse (varItems(0).Length < 1))))
 If Not NoList Then
 For iCounter As Integer = LBound(varItems) To UBound(varItems)
   If Len(varItems(iCounter)) > 0 Then
@@ -458,7 +458,7 @@ On Error GoTo Err_Handler
 cboTarget.Sorted = true
 cboTarget.SelectedIndex = -1
 cboTarget.Items.Clear()
-NoList = ((varItems Is Nothing) OrElse (varItems.Length = 1 AndAlso (varItems(0) Is Nothing OrElse (varItems(0).ToString.Length < 1))))
+NoList = ((varItems Is Nothing) OrElse (varItems.Length = 1 AndAlso (varItems(0) Is Nothing OrElse (varItems(0).Length < 1))))
 If Not NoList Then
 For iCounter As Integer = LBound(varItems) To UBound(varItems)
   If Len(varItems(iCounter)) > 0 Then
@@ -616,7 +616,7 @@ End Sub
 ''' (length 12) "final" starts at 7, past 12 - 6 = 6, so it passes. An empty list gives True; any
 ''' error gives False.
 ''' </summary>
-Friend Function StringEndsLike(ByVal strToFind As String, ByVal strItems As String(), Optional ByVal iWithinLastChars As Integer = 6) As Boolean
+Friend Function StringEndsLike(ByVal strToFind As String, ByVal strItems As String(), Optional ByVal iWithinLastChars As Integer = ComparisonModes.ssEndsWith) As Boolean
 Dim intCounter As Integer
 'string must be warnted within arguments but not within the functions below
 Dim boolYes As Boolean = True
