@@ -2,7 +2,6 @@ Option Compare Text
 Option Strict Off
 Option Explicit On
 Imports Microsoft.Office.Interop
-Imports PhraseSwapper.albeRia.meltemexCopyright
 
 Namespace albeRia
 Friend Class _PhraseLibrary
@@ -12,8 +11,8 @@ Friend Class _PhraseLibrary
     Private strDefaultLibraryAddress As String = "$B$3"
     Private strDefaultLibraryDestName As String = My.Resources.PsMessages.lbl_006
     Private strDefaultLibrarySheet As String = My.Resources.PsMessages.lbl_044
-    Private strDefaultLibraryName1 As String = My.Resources.PsMessages.lbl_039
-    Private strDefaultLibraryName2 As String = My.Resources.PsMessages.lbl_008
+    Private strDefaultLibraryHeader1 As String = My.Resources.PsMessages.lbl_039
+    Private strDefaultLibraryHeader2 As String = My.Resources.PsMessages.lbl_008
     Private strDefaultNoNameRange As String = My.Resources.PsMessages.Sel_002
     ''' <summary>
     ''' This copies the default only at construction. Setting DefaultLibrName later does not rename
@@ -81,19 +80,19 @@ Friend Class _PhraseLibrary
 
     Public Property DefaultLibrHeader1() As String
         Get
-            Return strDefaultLibraryName1
+            Return strDefaultLibraryHeader1
         End Get
         Set(ByVal Value As String)
-            strDefaultLibraryName1 = Value
+            strDefaultLibraryHeader1 = Value
         End Set
     End Property 'Set library header for 1st column
 
     Public Property DefaultLibrHeader2() As String
         Get
-            Return strDefaultLibraryName2
+            Return strDefaultLibraryHeader2
         End Get
         Set(ByVal Value As String)
-            strDefaultLibraryName2 = Value
+            strDefaultLibraryHeader2 = Value
         End Set
     End Property 'Set library header for 2nd column
 
@@ -160,7 +159,7 @@ Friend Class _PhraseLibrary
     End Sub 'Adjust Library Column Count
 
     Private Sub SetupHeaders()
-        Dim varColumnHeaders() As String = {strDefaultLibraryName1, strDefaultLibraryName2}
+        Dim varColumnHeaders() As String = {strDefaultLibraryHeader1, strDefaultLibraryHeader2}
         If Not rngLibrary Is Nothing Then
             ' Headers sit in the row above the library, so a library starting on row 1 gets none.
             ' At least two header cells are always written.
@@ -177,12 +176,12 @@ Friend Class _PhraseLibrary
     ''' </summary>
     Friend Function SetLibrary(ByVal boolRequireRangeName As Boolean, ByRef wbkThisSource As Excel.Workbook, ByVal boolForceMacrosOff As Boolean, Optional ByVal strCellAddress As String = "", Optional ByVal strLibrarySheet As String = "", Optional ByVal strLibrary As String = "") As Boolean 'determines which library to use validating the existence of a range containing phrases 
         Dim intLibraryCount As Integer
-        Dim wbkSheet As Excel.Worksheet
-        Dim wbkLibrarySheet As Excel.Worksheet
+        Dim wksSheet As Excel.Worksheet
+        Dim wksLibrarySheet As Excel.Worksheet
         Dim boolSetTestCell As Boolean
         Dim strTestCell As String
         Dim listSheet As String
-        wbkLibrarySheet = Nothing
+        wksLibrarySheet = Nothing
         boolSetTestCell = False
         SetLibrary = False
         rngLibrary = Nothing
@@ -190,7 +189,7 @@ Friend Class _PhraseLibrary
         If Not wbkLibrary Is Nothing Then
             ' The held workbook is kept when strLibrary is empty or matches the workbook name. Any
             ' other name releases it so that workbook is looked up instead.
-            If strLibrary.Length > 0 AndAlso String.Compare(strLibrary, wbkLibrary.Name.ToString, StringComparison.CurrentCultureIgnoreCase) <> 0 Then
+            If strLibrary.Length > 0 AndAlso String.Compare(strLibrary, wbkLibrary.Name, StringComparison.CurrentCultureIgnoreCase) <> 0 Then
                 wbkLibrary = Nothing
             End If
         End If
@@ -244,18 +243,18 @@ Friend Class _PhraseLibrary
                             strLibrarySheet = strDefaultLibrarySheet
                         End If 'Assign Library Sheet
 
-                        For Each wbkSheet In wbkLibrary.Worksheets
+                        For Each wksSheet In wbkLibrary.Worksheets
                             ' Sheet names are matched case-insensitively, and a sheet is added
                             ' only when none matches.
-                            If String.Compare(wbkSheet.Name.ToString, strLibrarySheet, StringComparison.CurrentCultureIgnoreCase) = 0 Then
-                                wbkLibrarySheet = wbkSheet
+                            If String.Compare(wksSheet.Name, strLibrarySheet, StringComparison.CurrentCultureIgnoreCase) = 0 Then
+                                wksLibrarySheet = wksSheet
                                 Exit For
                             End If
-                        Next wbkSheet
+                        Next wksSheet
 
-                        If wbkLibrarySheet Is Nothing Then
-                            wbkLibrarySheet = wbkLibrary.Worksheets.Add
-                            wbkLibrarySheet.Name = strLibrarySheet
+                        If wksLibrarySheet Is Nothing Then
+                            wksLibrarySheet = wbkLibrary.Worksheets.Add
+                            wksLibrarySheet.Name = strLibrarySheet
                         End If
                     Catch eX As Exception
                         'if there is any error, just move on.
@@ -267,9 +266,9 @@ Friend Class _PhraseLibrary
                         ' row above.
                         If strCellAddress.Length >= 2 Then
                             'Check address for validity 
-                            If IsError(wbkLibrarySheet.Range(strCellAddress)) Then
+                            If IsError(wksLibrarySheet.Range(strCellAddress)) Then
                                 GoTo SetupLibrary
-                            ElseIf wbkLibrarySheet.Range(strCellAddress).row = 1 Then
+                            ElseIf wksLibrarySheet.Range(strCellAddress).row = 1 Then
                                 GoTo SetupLibrary
                             End If
                         Else
@@ -284,15 +283,15 @@ SetupLibrary:
                         strCellAddress = strDefaultLibraryAddress 'Cell Address Error
                     End Try
                     'ensure that the library range is more than one column wide
-                    If wbkLibrarySheet.Range(strCellAddress).Columns.Count < 2 Then
-                        strTestCell = wbkLibrarySheet.Range(strCellAddress).Address _
-                        & ":" & wbkLibrarySheet.Range(strCellAddress).Offset(0, 1).Address
+                    If wksLibrarySheet.Range(strCellAddress).Columns.Count < 2 Then
+                        strTestCell = wksLibrarySheet.Range(strCellAddress).Address _
+                        & ":" & wksLibrarySheet.Range(strCellAddress).Offset(0, 1).Address
                         'apply the updated test cell
-                        strCellAddress = wbkLibrarySheet.Range(strTestCell).Address
+                        strCellAddress = wksLibrarySheet.Range(strTestCell).Address
                     End If 'expand the address
 
                     'Create the name range
-                    wbkLibrary.Names.Add(strLibraryName, "='" & wbkLibrarySheet.Name & "'!" & strCellAddress)
+                    wbkLibrary.Names.Add(strLibraryName, "='" & wksLibrarySheet.Name & "'!" & strCellAddress)
 
                     rngLibrary = meltemexCopyright.GetNameRange(wbkLibrary, strLibraryName)
                     ' Headers are written only when the default address was substituted. With
@@ -314,8 +313,8 @@ SetupLibrary:
         End If
 
         ' Final Cleanup
-        wbkLibrarySheet = Nothing
-        wbkSheet = Nothing
+        wksLibrarySheet = Nothing
+        wksSheet = Nothing
     End Function 'Select Library workbook, worksheet & range
 
     Friend Function LoadPhraseListArray(ByVal intRunIncrement As Integer, ByVal intRunLimit As Integer) As String(,)
@@ -428,8 +427,8 @@ err_trap:
 
         Next
 
-        PublishPhraseListArray = rngCell.Worksheet.Range(rngCell.Address.ToString & ":" & _
-        rngCell.Offset(UBound(varList, 2), intColumnLimit).Address.ToString)
+        PublishPhraseListArray = rngCell.Worksheet.Range(rngCell.Address & ":" & _
+        rngCell.Offset(UBound(varList, 2), intColumnLimit).Address)
 
 exit_function:
         On Error Resume Next
