@@ -124,12 +124,12 @@ Public Class ctsleuPhraseSwap
     ''' <summary>
     ''' Shape type numbers consulted by CheckThisShape in a fixed order; see there.
     ''' </summary>
-    Private strShapesExclusionDefault() As Integer = {-2, 3, 4, 15, 22, 23}
-    Private strShapesTextFrameDefault() As Integer = {1, 2, 8, 17}
-    Private strShapesTextFrame2Default() As Integer = {5} ' picture
-    Private strShapesGroupedDefault() As Integer = {6}
-    Private strShapesDiagramsDefault() As Integer = {21, intRunLimitTrial}
-    Private strShapesAltsOnlyDefault() As Integer = {7, 9, 10, 11, 13, 14, 16, 18, 19, 20}
+    Private intShapesExclusionDefault() As Integer = {-2, 3, 4, 15, 22, 23}
+    Private intShapesTextFrameDefault() As Integer = {1, 2, 8, 17}
+    Private intShapesTextFrame2Default() As Integer = {5} ' picture
+    Private intShapesGroupedDefault() As Integer = {6}
+    Private intShapesDiagramsDefault() As Integer = {21, 24}
+    Private intShapesAltsOnlyDefault() As Integer = {7, 9, 10, 11, 13, 14, 16, 18, 19, 20}
 
     Friend Sub New(Optional ByVal strFlag As String = "Trial")
         GetAllUserOptions()
@@ -438,7 +438,6 @@ Public Class ctsleuPhraseSwap
     ''' </summary>
     Friend Function GetUserRunPrefs(ByRef frmPrefs As frmMain, ByRef appTarget As Excel.Application) As Boolean
         On Error GoTo L1
-        Dim strRangeAddr, strSheetAddr As String
         Dim boolResult As Boolean = False
 
         ' -- note that settings are viritually checked by the frmPrefs validate events
@@ -463,14 +462,13 @@ Public Class ctsleuPhraseSwap
         Else
 
             Dim sTag As String = ""
-            Dim i, j, q As Integer
+            Dim j As Integer
 
             If Not frmPrefs.Tag.ToString Is Nothing Then sTag = frmPrefs.Tag.ToString
             If sTag Like "OptExcelPhraseSwapv*" Then
                 On Error Resume Next ' -- if user closes form with "X"
                 '                     '    on upper right and form is then disposed
                 boolIgnoreHiddenSheets = False
-                Dim arrSheets() As String
                 Dim strTargetName As String
                 ' Selecting the Sel_003 entry opens the visibility gate in AccumPhrases. The list
                 ' test there then admits only visible sheets.
@@ -586,7 +584,7 @@ L1:
 
         ' -- likely the true address is the only way to get it here
         If oForm.cbRange.SelectedIndex >= 0 Then strRange = oForm.cbRange.Items.Item(oForm.cbRange.SelectedIndex).ToString
-        If Not oForm.txtCellRef.Text Is Nothing Then strCell = oForm.txtCellRef.Text.ToString
+        If Not oForm.txtCellRef.Text Is Nothing Then strCell = oForm.txtCellRef.Text
         If oForm.cbPhraseSht.SelectedIndex >= 0 Then strSheet = oForm.cbPhraseSht.Items.Item(oForm.cbPhraseSht.SelectedIndex).ToString
 
         ' Keeps an application already set; GetUserRunPrefs, by contrast, replaces a different
@@ -744,7 +742,6 @@ L1:
     Private Function WorkToDo() As Integer
         Dim boolAbort As Boolean = False
         On Error GoTo L1
-        Dim rngComputable As Excel.Range
 
         Dim sht As Excel.Worksheet
 
@@ -806,8 +803,6 @@ L1:
         Dim chrtTarget As Excel.Chart
         Dim boolGo As Boolean
         Dim intSheetRow As Integer
-        Dim intWork, intCurWork As Integer
-        Dim x, y As Integer
         Dim intLibrarySize As Integer = 0
 
 
@@ -1053,9 +1048,9 @@ L3:
     ''' </summary>
     Private Function ListPivotDependancies(ByVal wksSheet As Excel.Worksheet, ByVal oXLConverter As ctsleuExcel) As String()
         Dim ctNewTab As Excel.Worksheet
-        Dim intEach, intTableIndex As Integer
+        Dim intTableIndex As Integer
         Dim pvtTable As Excel.PivotTable
-        Dim rngOneCol As Excel.Range
+        Dim rngHeaderRow As Excel.Range
         Dim strSrc() As String = Nothing
         Dim strThisName, strThisAddress As String
         strThisName = ""
@@ -1071,18 +1066,18 @@ L3:
                     '    Don't try to check them all
                     If IsArray(pvtTable.SourceData) Then
                         Dim xFirst, yFirst As Integer
-                        Dim x, y, z As Integer
-                        Dim thing2(,) As Object = pvtTable.SourceData
-                        xFirst = thing2.GetLowerBound(0)
-                        yFirst = thing2.GetLowerBound(1)
+                        Dim y, z As Integer
+                        Dim varSourceData(,) As Object = pvtTable.SourceData
+                        xFirst = varSourceData.GetLowerBound(0)
+                        yFirst = varSourceData.GetLowerBound(1)
                         ' The SourceData of a multiple-consolidation pivot is a 2-D array whose
                         ' rows each start with a source address, and only column yFirst is read.
                         ' With COM arrays based at 1, three sources give an upper bound of 3, a
                         ' list of three entries and z running 0 to 2.
-                        Array.Resize(strPivotExcludes, thing2.GetUpperBound(0))
+                        Array.Resize(strPivotExcludes, varSourceData.GetUpperBound(0))
                         z = strPivotExcludes.GetLowerBound(0)
-                        For y = xFirst To thing2.GetUpperBound(0)
-                            strPivotExcludes(z) = thing2(y, yFirst).ToString
+                        For y = xFirst To varSourceData.GetUpperBound(0)
+                            strPivotExcludes(z) = varSourceData(y, yFirst).ToString
                             z = z + 1
                         Next
 
@@ -1091,7 +1086,7 @@ L3:
                         strPivotExcludes(0) = pvtTable.SourceData.ToString
                     End If
                     For intTableIndex = 0 To strPivotExcludes.GetUpperBound(0)
-                        rngOneCol = Nothing
+                        rngHeaderRow = Nothing
                         strThisName = meltemexCopyright.GetTheSheetName(strPivotExcludes(intTableIndex))
                         If strThisName = wksSheet.Name Then
                             strThisAddress = strPivotExcludes(intTableIndex).Substring(meltemexCopyright.EndOfSheetNameInAddr(strPivotExcludes(intTableIndex), True))
@@ -1102,9 +1097,9 @@ L3:
                                 ' its first row $A$1:$D$1 holds the headers. A source that cannot
                                 ' be converted or found is skipped.
                                 strThisAddress = meltemexApp.ConvertFormula(strThisAddress, Excel.XlReferenceStyle.xlR1C1, Excel.XlReferenceStyle.xlA1, True)
-                                rngOneCol = wksSheet.Range(strThisAddress).Rows(1)
-                                If Not rngOneCol Is Nothing Then
-                                    strSrc = oUtility.MergeArr(strSrc, oXLConverter.RangeToAddress(rngOneCol), True)
+                                rngHeaderRow = wksSheet.Range(strThisAddress).Rows(1)
+                                If Not rngHeaderRow Is Nothing Then
+                                    strSrc = oUtility.MergeArr(strSrc, oXLConverter.RangeToAddress(rngHeaderRow), True)
                                 End If
                             Catch ex As Exception
                             End Try
@@ -1123,19 +1118,13 @@ L3:
         On Error GoTo L8
         Dim SubjectRange As Excel.Range
         Dim TargetRange As Excel.Range
-        Dim ThisWorksheet As Excel.Worksheet
         Dim objObject As Excel.ChartObject
-        Dim rngCell As Excel.Range
-        Dim oComment As Excel.Comment
-        Dim oleObj As Excel.OLEObject
-        Dim oShape As Excel.Shape
         Dim strLastCell As String
         ListPhrases = Nothing
         ' LastCell is the bottom-right corner of the area Excel tracks as used. GetSpecialRange
         ' narrows the search to the used range in any case.
         strLastCell = wksSheet.Cells.SpecialCells(Excel.XlCellType.xlCellTypeLastCell).Address
         SubjectRange = wksSheet.Range("$A$1:" & strLastCell)
-        Dim xlListObj As Excel.ListObject
         Dim pvtTable As Excel.PivotTable
         Dim varPivotExcludes() As String = Nothing
         Dim xlCnvt As ctsleuExcel
@@ -1334,10 +1323,6 @@ L7:
             ListPhrases = strLibrary
         End If
         objObject = Nothing
-        rngCell = Nothing
-        oComment = Nothing
-        oleObj = Nothing
-        oShape = Nothing
 
         Exit Function
 L8:
@@ -1355,9 +1340,6 @@ L8:
                                 , Optional ByRef wrkThread As System.ComponentModel.BackgroundWorker = Nothing _
                                  , Optional ByRef e As System.ComponentModel.DoWorkEventArgs = Nothing) As String(,)
         On Error GoTo L4
-        Dim objObject As Excel.ChartObject
-        Dim oleObj As Excel.OLEObject
-        Dim oShape As Excel.Shape
 
         ListPhrases = Nothing
 
@@ -1428,9 +1410,6 @@ L3:
         If Not boolReplaceMe Then
             ListPhrases = strLibrary
         End If
-        objObject = Nothing
-        oleObj = Nothing
-        oShape = Nothing
         Exit Function
 L4:
         If meltemexMode = "Debug" Then
@@ -1480,7 +1459,7 @@ L4:
         ' -- six for print header/footer parts
         If intRunItems > intRunLimit AndAlso Not boolReplaceMe Then Return varPhraseList
         Dim intHF As Integer = 1
-        Dim strWork, strHeadFoot, strNEWHeadFoot As String
+        Dim strWork, strNEWHeadFoot As String
         Dim i As Integer
         Dim strHFList() As String
         Dim pgsTemp As Excel.PageSetup
@@ -1559,7 +1538,7 @@ L1:
 
 
         Dim intHF As Integer = 1
-        Dim strWork, strHeadFoot, strNEWHeadFoot As String
+        Dim strWork As String
         Dim i As Integer
         Dim strHFList() As String
         Dim pgsTemp As Excel.PageSetup
@@ -1641,7 +1620,7 @@ L1:
         Dim intCdnBoldPos As Integer
         If intRunItems > intRunLimit AndAlso Not boolReplaceMe Then Return varPhraseList
 
-        Dim strWorkComment, strWork As String
+        Dim strWorkComment As String
         Dim rngTarget As Excel.Range
         Dim CurrentComment As Excel.Comment
         ' Every comment on the sheet counts as searched, hidden ones included.
@@ -1658,7 +1637,7 @@ L1:
             ' a hidden comment is skipped.
             rngTarget = CurrentComment.Parent
             ' -- do not combine with object check as comment could be on a excluded range cell
-            If boolDoHiddenCells OrElse (CType(rngTarget.EntireColumn.Hidden.Equals(False), Boolean) AndAlso CType(rngTarget.EntireRow.Hidden.Equals(False), Boolean)) Then
+            If boolDoHiddenCells OrElse (rngTarget.EntireColumn.Hidden.Equals(False) AndAlso rngTarget.EntireRow.Hidden.Equals(False)) Then
                 If boolReplaceMe Then
                     strWorkComment = ""
                     ' must be the text to avoid bolding
@@ -1735,7 +1714,6 @@ L1:
     Friend Function CheckShapeGroup(ByRef wksShapes As Excel.GroupShapes _
             , ByRef varPhraseList As String(,) _
             , ByRef oleShapes As Excel.OLEObjects) As String(,)
-        Dim intSwitch As Integer = 0
         For i As Integer = 1 To wksShapes.Count
             Try
                 varPhraseList = CheckThisShape(wksShapes.Item(i), varPhraseList, oleShapes, wksShapes.Item(i).Type = Microsoft.Office.Core.MsoShapeType.msoAutoShape)
@@ -1751,7 +1729,6 @@ L1:
                     , ByRef oOleShapes As Excel.OLEObjects _
                     , Optional ByVal boolDoTextFrame2 As Boolean = False) As String(,)
         ' -- as each item is processed and expanded, the phrase list will be appended
-        Dim strType As String
         Dim strText As String
         Dim strAlt As String
         Dim intType As Integer = theShape.Type
@@ -1760,10 +1737,10 @@ L1:
         ' Type lists are tested in this order: excluded, alternative text only, TextFrame2,
         ' TextFrame, grouped, diagrams; every other type is treated as an OLE object or control. A
         ' type that appears in two lists is handled by the first one.
-        If Array.IndexOf(strShapesExclusionDefault, intType) >= 0 Then
+        If Array.IndexOf(intShapesExclusionDefault, intType) >= 0 Then
             ' -- not implimented, especially picture or colorgrade as it is usually meaningless characters
         Else
-            If Array.IndexOf(strShapesAltsOnlyDefault, intType) >= 0 Then
+            If Array.IndexOf(intShapesAltsOnlyDefault, intType) >= 0 Then
                 ' the alternative text is the only text of these shapes
                 Dim boolAlt As Boolean = True
                 Try
@@ -1792,7 +1769,7 @@ L1:
             Else
                 ' boolDoTextFrame2 forces this path; CheckShapeGroup sets it for AutoShape members
                 ' of a group.
-                If Array.IndexOf(strShapesTextFrame2Default, intType) >= 0 OrElse boolDoTextFrame2 Then
+                If Array.IndexOf(intShapesTextFrame2Default, intType) >= 0 OrElse boolDoTextFrame2 Then
                     Dim boolAlt, boolText As Boolean
                     boolAlt = True
                     boolText = True
@@ -1858,7 +1835,7 @@ L1:
                         End If
                     End If
                 Else
-                    If Array.IndexOf(strShapesTextFrameDefault, intType) >= 0 Then
+                    If Array.IndexOf(intShapesTextFrameDefault, intType) >= 0 Then
                         Dim boolAlt, boolText As Boolean
                         boolAlt = True
                         boolText = True
@@ -1924,18 +1901,18 @@ L1:
                     Else
                         ' varPhraseList is ByRef in CheckShapeGroup, so phrases from group members
                         ' reach the caller's array even though the return value is not used here.
-                        If Array.IndexOf(strShapesGroupedDefault, intType) >= 0 Then
+                        If Array.IndexOf(intShapesGroupedDefault, intType) >= 0 Then
                             ' msoGroup   6
                             CheckShapeGroup(theShape.GroupItems, varPhraseList, oOleShapes)
                         Else ' diagrams
-                            If Array.IndexOf(strShapesDiagramsDefault, intType) >= 0 Then
+                            If Array.IndexOf(intShapesDiagramsDefault, intType) >= 0 Then
                                 CheckShapeGroup(theShape.GroupItems, varPhraseList, oOleShapes)
                             Else
                                 ' -- OLE Objects, buttons, frames textboxes, listbox combobox (no acquire)
                                 Dim oleThing As Excel.OLEObject = Nothing
-                                Dim strThisName, strLinkType, strErr, strWork As String
+                                Dim strThisName, strProgID, strErr, strWork As String
                                 strThisName = ""
-                                strLinkType = ""
+                                strProgID = ""
                                 strErr = ""
                                 strWork = ""
                                 If intType = Microsoft.Office.Core.MsoShapeType.msoEmbeddedOLEObject Then
@@ -1956,7 +1933,7 @@ L1:
                                         ' GetThisOLEobj. Example: Forms.CommandButton.1 gives
                                         ' CommandButton. With only one dot, as in Excel.Sheet, the
                                         ' part before it (Excel) is taken.
-                                        strLinkType = Mid(oleThing.progID, InStrRev(oleThing.progid _
+                                        strProgID = Mid(oleThing.progID, InStrRev(oleThing.progid _
                                                 , ".", InStrRev(oleThing.progid, ".") - 1) + 1 _
                                                 , InStrRev(oleThing.progid, ".") _
                                                 - InStrRev(oleThing.progid, ".", InStrRev(oleThing.progid, ".") - 1) - 1)
@@ -1967,7 +1944,7 @@ L1:
                                         strErr = My.Resources.PsMessages.lbl_019
                                         If strThisName.Length > 0 Then strErr = strErr & "  | " & My.Resources.PsMessages.lbl_073 & strThisName
                                         If strWork.Length > 0 Then strErr = strErr & "  | " & My.Resources.PsMessages.lbl_003 & strWork
-                                        If strLinkType.Length > 0 Then strErr = strErr & "  | " & My.Resources.PsMessages.lbl_005 & strLinkType
+                                        If strProgID.Length > 0 Then strErr = strErr & "  | " & My.Resources.PsMessages.lbl_005 & strProgID
                                         strErr = strErr & vbCrLf
                                         ' Each distinct failure text is added to RunDetails once,
                                         ' however many shapes produce it.
@@ -1977,10 +1954,10 @@ L1:
                                     ' name, and such a shape is left unchanged.
                                     If Not oleThing Is Nothing Then
                                         If boolReplaceMe Then
-                                            SwapThisObject(oleThing, strLinkType, varPhraseList)
+                                            SwapThisObject(oleThing, strProgID, varPhraseList)
                                             intSwapsMade = intSwapsMade + 1
                                         Else
-                                            varPhraseList = GetThisOLEobj(oleThing, strLinkType, varPhraseList)
+                                            varPhraseList = GetThisOLEobj(oleThing, strProgID, varPhraseList)
                                         End If
                                     End If
                                 End If
@@ -2093,10 +2070,9 @@ L1:
                    ByRef varPhraseList As String(,)) As Boolean
         Dim i As Integer
         Dim oItem As Object
-        Dim strWork, strText, strSource, strEntry As String
+        Dim strWork, strText, strSource As String
         strWork = ""
         strText = ""
-        strEntry = ""
         Err.Clear()
         Dim boolChanged As Boolean = False
         ' getting... different for active x caption - and sometimes for listboxes
@@ -2157,7 +2133,6 @@ L1:
                     If strWork = "" Then
                         If 0 < oTarget.Object.listcount Then
                             ' -- static array list
-                            Dim intChange As Integer = 0
                             For i = 0 To oTarget.Object.listcount - 1
                                 oItem = oTarget.Object.list(i)
                                 If oItem.ToString.Length > 0 Then
@@ -2199,7 +2174,7 @@ L1:
         If intRunItems > intRunLimit AndAlso Not boolReplaceMe Then Return varPhraseList
 
         Dim boolWork As Boolean
-        Dim strAddress As String
+        Dim strNewWork As String
         Dim meltemex As Excel.Range
         Dim intCount, intValueType As Integer
         Dim strWork, formula1, formula2, inputtitle As String
@@ -2211,13 +2186,13 @@ L1:
                     Continue For
                 End If
             End If
-            If boolDoHiddenCells OrElse (CType(meltemex.EntireColumn.Hidden.Equals(False), Boolean) AndAlso CType(meltemex.EntireRow.Hidden.Equals(False), Boolean)) Then
+            If boolDoHiddenCells OrElse (meltemex.EntireColumn.Hidden.Equals(False) AndAlso meltemex.EntireRow.Hidden.Equals(False)) Then
                 boolWork = True
             Else
                 boolWork = False
             End If
 
-            If boolWork AndAlso Array.IndexOf(strExcludes, CType(meltemex.Address, String)) < 0 Then
+            If boolWork AndAlso Array.IndexOf(strExcludes, meltemex.Address) < 0 Then
                 Dim valid As Excel.Validation = meltemex.Validation
                 ' -- reading the type generates an error when the cell has no validation.
                 '    This is the only way to distinguish the difference
@@ -2232,7 +2207,7 @@ L1:
                 intValueType = valid.Type
                 If 0 = Err.Number Then
                     On Error GoTo L1
-                    If valid.Type = 3 Then
+                    If valid.Type = Excel.XlDVType.xlValidateList Then
                         inputtitle = valid.inputtitle
                         errorTitle = valid.errortitle
                         inputMessage = valid.inputmessage
@@ -2254,21 +2229,21 @@ L1:
                                 On Error GoTo L1
                                 If strWork <> "" Then
                                     If boolReplaceMe Then
-                                        strAddress = ""
+                                        strNewWork = ""
                                         ' With a comma list separator, Yes,No,Maybe with Yes
                                         ' mapped to Oui is written back as Oui,No,Maybe.
-                                        strAddress = BuildPhraseFromParts(strWork, False, ",", varPhraseList)
+                                        strNewWork = BuildPhraseFromParts(strWork, False, ",", varPhraseList)
                                         ' get the correct usable form of the string
-                                        If StrComp(strAddress, strWork, CompareMethod.Binary) <> 0 Then
+                                        If StrComp(strNewWork, strWork, CompareMethod.Binary) <> 0 Then
                                             ' Formula1 and Formula2 are written through Modify,
                                             ' which keeps the cell's current validation type.
                                             Select Case intCount
-                                                Case 1 : valid.inputtitle = strAddress
-                                                Case 2 : valid.errortitle = strAddress
-                                                Case 3 : valid.inputmessage = strAddress
-                                                Case 4 : valid.errormessage = strAddress
-                                                Case 5 : valid.Modify(meltemex.Validation.Type, , , strAddress)
-                                                Case 6 : valid.Modify(meltemex.Validation.Type, , , , strAddress)
+                                                Case 1 : valid.inputtitle = strNewWork
+                                                Case 2 : valid.errortitle = strNewWork
+                                                Case 3 : valid.inputmessage = strNewWork
+                                                Case 4 : valid.errormessage = strNewWork
+                                                Case 5 : valid.Modify(meltemex.Validation.Type, , , strNewWork)
+                                                Case 6 : valid.Modify(meltemex.Validation.Type, , , , strNewWork)
                                             End Select
                                             intSwapsMade = intSwapsMade + 1
                                         End If
@@ -2295,7 +2270,7 @@ L1:
                 ' as A10 and J1, not for every tenth cell counted.
                 If Not lblUpdateStatus Is Nothing Then
                     If Not lblUpdateStatus Is Nothing Then
-                        oUtility.LoadLabel(lblUpdateStatus, My.Resources.PsMessages.lbl_024 & meltemex.Worksheet.Name().ToString & ": " & meltemex.Address().ToString(), True)
+                        oUtility.LoadLabel(lblUpdateStatus, My.Resources.PsMessages.lbl_024 & meltemex.Worksheet.Name() & ": " & meltemex.Address(), True)
                     End If
                 End If
             End If
@@ -2334,9 +2309,8 @@ L1:
                 , Optional ByRef wrkThread As System.ComponentModel.BackgroundWorker = Nothing _
                 , Optional ByRef e As System.ComponentModel.DoWorkEventArgs = Nothing) As String(,)
         ' as each item is processed and expanded, the phrase list will be appended
-        Dim strAddress As String
         Dim intCounter, intVariation As Integer
-        Dim strFormat, strNewFormat, strOriginalFormat, strNewOriginalFormat, strWork As String
+        Dim strFormat, strNewFormat, strNewFormat2, strFormat2 As String
         Dim index As Integer = 0  ' comes back negative if not found
         Dim intFCIndex As Integer = 0
         Dim strListOfIndexed(0), strListOFF1(0), strListOfF2(0) As String
@@ -2346,7 +2320,6 @@ L1:
         If intRunItems > intRunLimit AndAlso Not boolReplaceMe Then Return varPhraseList
 
         Dim formatcondition As Excel.FormatCondition
-        Dim formula As String = ""
         Dim boolFound As Boolean
         Dim strAppliesTo As String
         Dim boolMatch As Boolean
@@ -2360,10 +2333,9 @@ L1:
                     Continue For
                 End If
             End If
-            If boolDoHiddenCells OrElse (CType(meltemex.EntireColumn.Hidden.Equals(False), Boolean) AndAlso CType(meltemex.EntireRow.Hidden.Equals(False), Boolean)) Then
+            If boolDoHiddenCells OrElse (meltemex.EntireColumn.Hidden.Equals(False) AndAlso meltemex.EntireRow.Hidden.Equals(False)) Then
                 If meltemex.FormatConditions.Count > 0 Then
                     intCounter = meltemex.FormatConditions.Count
-                    strAddress = meltemex.Address
                     If boolReplaceMe Then
                         For intCount As Integer = 1 To intCounter
                             formatcondition = meltemex.FormatConditions.Item(intCount)
@@ -2401,8 +2373,8 @@ L1:
                                 On Error GoTo L1
                             End If
                             If Not boolFound Then
-                                strNewOriginalFormat = ""
-                                strOriginalFormat = ""
+                                strFormat2 = ""
+                                strNewFormat2 = ""
                                 ' Formula1 is looked up as it reads, and Modify receives it in the
                                 ' same reference style.
                                 strFormat = formatcondition.Formula1.ToString()
@@ -2413,22 +2385,22 @@ L1:
                                 Err.Clear()
                                 On Error Resume Next
                                 ' Formula2 often does not exist. Reading it then raises, Resume
-                                ' Next leaves strNewOriginalFormat empty, and only Formula1 is
+                                ' Next leaves strFormat2 empty, and only Formula1 is
                                 ' rewritten below.
-                                strNewOriginalFormat = formatcondition.Formula2.ToString()
+                                strFormat2 = formatcondition.Formula2.ToString()
                                 ' do not add record unless there is a valid format
-                                If strNewOriginalFormat.Length > 0 Then
-                                    strOriginalFormat = strNewOriginalFormat
-                                    If Not HasExcludedFormulas(strNewOriginalFormat, strSwapExclusionList) Then
-                                        strOriginalFormat = BuildPhraseFromParts(strNewOriginalFormat, True, Chr(34), varPhraseList)
+                                If strFormat2.Length > 0 Then
+                                    strNewFormat2 = strFormat2
+                                    If Not HasExcludedFormulas(strFormat2, strSwapExclusionList) Then
+                                        strNewFormat2 = BuildPhraseFromParts(strFormat2, True, Chr(34), varPhraseList)
                                     End If
                                 End If
                                 ' Modify gets the condition's own type, and a cell-value condition its own
                                 ' comparison, so the rule tests what it tested before.
-                                If Err.Number = 0 AndAlso strNewOriginalFormat.Length > 0 Then
+                                If Err.Number = 0 AndAlso strFormat2.Length > 0 Then
                                     If StrComp(strNewFormat, strFormat, CompareMethod.Binary) <> 0 OrElse _
-                                            StrComp(strOriginalFormat, strNewOriginalFormat, CompareMethod.Binary) <> 0 Then
-                                        formatcondition.Modify(formatcondition.Type, If(formatcondition.Type = Excel.XlFormatConditionType.xlCellValue, formatcondition.Operator, System.Type.Missing), strNewFormat, strOriginalFormat)
+                                            StrComp(strNewFormat2, strFormat2, CompareMethod.Binary) <> 0 Then
+                                        formatcondition.Modify(formatcondition.Type, If(formatcondition.Type = Excel.XlFormatConditionType.xlCellValue, formatcondition.Operator, System.Type.Missing), strNewFormat, strNewFormat2)
                                         intSwapsMade = intSwapsMade + 1
                                     End If
                                 ElseIf StrComp(strNewFormat, strFormat, CompareMethod.Binary) <> 0 Then
@@ -2448,14 +2420,14 @@ L1:
                         ' Acquire mode reads both formulas for every cell without de-duplication.
                         ' Repeats are dropped later by AddToListIfNeeded.
                         For intVariation = 1 To intCounter
-                            strNewOriginalFormat = ""
+                            strFormat2 = ""
                             strNewFormat = meltemex.FormatConditions.Item(intVariation).Formula1.ToString
                             Err.Clear()
                             ' This Resume Next stays in force for the rest of the cell loop.
                             On Error Resume Next
-                            strNewOriginalFormat = meltemex.FormatConditions.Item(intVariation).Formula2.ToString
+                            strFormat2 = meltemex.FormatConditions.Item(intVariation).Formula2.ToString
                             varPhraseList = BreakPhraseToParts(strNewFormat, True, varPhraseList)
-                            If strNewOriginalFormat <> "" Then varPhraseList = BreakPhraseToParts(strNewOriginalFormat, True, varPhraseList)
+                            If strFormat2 <> "" Then varPhraseList = BreakPhraseToParts(strFormat2, True, varPhraseList)
                         Next
                     End If
                 End If
@@ -2469,7 +2441,7 @@ L1:
             If meltemex.Row Mod 10 = 0 OrElse meltemex.Column Mod 10 = 0 Then
                 If Not lblUpdateStatus Is Nothing Then
                     If Not lblUpdateStatus Is Nothing Then
-                        oUtility.LoadLabel(lblUpdateStatus, My.Resources.PsMessages.lbl_015 & meltemex.Worksheet.Name().ToString & ": " & meltemex.Address().ToString(), True)
+                        oUtility.LoadLabel(lblUpdateStatus, My.Resources.PsMessages.lbl_015 & meltemex.Worksheet.Name() & ": " & meltemex.Address(), True)
                     End If
                 End If
             End If
@@ -2508,7 +2480,7 @@ L1:
         If intRunItems > intRunLimit AndAlso Not boolReplaceMe Then Return varPhraseList
 
         Dim boolGO As Boolean
-        Dim strThisFormula, strNewFormula As String
+        Dim strNewFormula As String
         Dim meltemex As Excel.Range
 
         For Each meltemex In rngOfInterest
@@ -2518,12 +2490,12 @@ L1:
                     Continue For
                 End If
             End If
-            If boolDoHiddenCells OrElse (CType(meltemex.EntireColumn.Hidden.Equals(False), Boolean) AndAlso CType(meltemex.EntireRow.Hidden.Equals(False), Boolean)) Then
+            If boolDoHiddenCells OrElse (meltemex.EntireColumn.Hidden.Equals(False) AndAlso meltemex.EntireRow.Hidden.Equals(False)) Then
                 If Not IsError(meltemex.Value()) Then
                     If Not meltemex.Formula Is Nothing Then
                         ' Addresses are compared as exact strings in the absolute form that
                         ' Range.Address gives by default, such as $B$2.
-                        If Array.IndexOf(strExcludes, CType(meltemex.Address, String)) < 0 Then
+                        If Array.IndexOf(strExcludes, meltemex.Address) < 0 Then
                             ' can either be accumulate or replace
                             If boolReplaceMe AndAlso Not HasExcludedFormulas(meltemex.Formula.ToString, strSwapExclusionList) Then
                                 ' Reached only when no function from the swap exclusion list
@@ -2607,7 +2579,7 @@ L1:
             ' -- only show every tenth active cell
             If meltemex.Row Mod 10 = 0 OrElse meltemex.Column Mod 10 = 0 Then
                 If Not lblUpdateStatus Is Nothing AndAlso Not lblUpdateStatus Is Nothing Then
-                    oUtility.LoadLabel(lblUpdateStatus, My.Resources.PsMessages.lbl_014 & meltemex.Worksheet.Name().ToString & ": " & meltemex.Address().ToString(), True)
+                    oUtility.LoadLabel(lblUpdateStatus, My.Resources.PsMessages.lbl_014 & meltemex.Worksheet.Name() & ": " & meltemex.Address(), True)
                 End If
             End If
         Next
@@ -2628,7 +2600,6 @@ L1:
                 , Optional ByRef e As System.ComponentModel.DoWorkEventArgs = Nothing) As String(,)
         Dim boolGO As Boolean
         Dim strThisFormula, strNewFormula, strAddress As String
-        Dim strWork() As String
         Dim theName As Excel.Name
         For Each theName In curWbk.Names
             If Not wrkThread Is Nothing Then
@@ -2655,7 +2626,7 @@ L1:
                         End If
                     Catch ex As Exception
                     End Try
-                ElseIf Not HasExcludedFormulas(CStr(strThisFormula), strAcquireExclusionList) Then
+                ElseIf Not HasExcludedFormulas(strThisFormula, strAcquireExclusionList) Then
                     varPhraseList = BreakPhraseToParts(strThisFormula, True, varPhraseList)
                 End If
             End If
@@ -2670,8 +2641,6 @@ L1:
     , Optional ByRef wrkThread As System.ComponentModel.BackgroundWorker = Nothing _
     , Optional ByRef e As System.ComponentModel.DoWorkEventArgs = Nothing) As String(,)
         Dim boolWork As Boolean
-        Dim varWork As Collection
-        varWork = New Collection
         boolWork = False
 
         On Error GoTo L1
@@ -2685,10 +2654,10 @@ L1:
                     Continue For
                 End If
             End If
-            If boolDoHiddenCells OrElse (CType(meltemex.EntireColumn.Hidden.Equals(False), Boolean) AndAlso CType(meltemex.EntireRow.Hidden.Equals(False), Boolean)) Then
+            If boolDoHiddenCells OrElse (meltemex.EntireColumn.Hidden.Equals(False) AndAlso meltemex.EntireRow.Hidden.Equals(False)) Then
 
                 If Not meltemex.Value Is Nothing Then
-                    If Array.IndexOf(strExcludes, CType(meltemex.Address, String).ToString) < 0 Then
+                    If Array.IndexOf(strExcludes, meltemex.Address) < 0 Then
 
                         boolWork = False
                         ' IsPhrase screens out numbers, dates, file names or URLs, and texts
@@ -2747,7 +2716,7 @@ L1:
             If meltemex.Row Mod 10 = 0 OrElse meltemex.Column Mod 10 = 0 Then
                 If Not lblUpdateStatus Is Nothing Then
                     If Not lblUpdateStatus Is Nothing Then
-                        oUtility.LoadLabel(lblUpdateStatus, My.Resources.PsMessages.lbl_014 & meltemex.Worksheet.Name().ToString & ": " & meltemex.Address().ToString(), True)
+                        oUtility.LoadLabel(lblUpdateStatus, My.Resources.PsMessages.lbl_014 & meltemex.Worksheet.Name() & ": " & meltemex.Address(), True)
                     End If
                 End If
             End If
@@ -2858,7 +2827,6 @@ L1:
         ' -- handy-dandy onErrResume statement
         On Error GoTo L1
         ' -- end of error alternative
-        Dim strThisWasFound As String
         Dim i, intThis, x, y, z As Integer
         Dim strConcatenate, strDelim As String
         strDelim = ","
@@ -2992,7 +2960,7 @@ L1:
         ' -- handy-dandy onErrResume statement
         On Error GoTo L2
 
-        Dim boolLegit As Boolean = False
+        Dim boolIsFileName As Boolean = False
         ' The default is the caller's text before trimming, so leading and trailing spaces survive
         ' when nothing matches.
         strResult = strPhrase
@@ -3012,9 +2980,9 @@ L1:
         ElseIf intResultPosition > UBound(varPhraseList, 1) Then
             boolBadSearchX = True
         End If
-        boolLegit = meltemexCopyright.LikeFileName(strPhrase, boolIgnoreFiles, boolIgnoreURL)
+        boolIsFileName = meltemexCopyright.LikeFileName(strPhrase, boolIgnoreFiles, boolIgnoreURL)
 
-        If Not boolBadSearchX AndAlso Not boolLegit Then
+        If Not boolBadSearchX AndAlso Not boolIsFileName Then
             Dim Expression As New System.Text.RegularExpressions.Regex("[\/\\\:\?\*\[\]]")
             For i = LBound(varPhraseList, 2) To UBound(varPhraseList, 2)
                 ' Under Option Compare Text this = ignores case: a library entry "total" matches a
@@ -3198,12 +3166,11 @@ L1:
 
 
     Private Function CheckThisXLChart(ByRef oChart As Excel.Chart, ByVal varPhraseList As String(,)) As String(,)
-        Dim strTitle As String = ""
         CheckThisXLChart = varPhraseList
         Dim oChartTitle As Excel.ChartTitle
         Dim intAxisIndex As Byte
         Dim intAxisGroup As Excel.XlAxisGroup
-        Dim intAxisType As Byte
+        Dim intGroupIndex As Byte
         Dim oAxis As Excel.Axis
         Dim oAxisTitle As Excel.AxisTitle
         ' -- handy-dandy onErrResume statement
@@ -3214,7 +3181,6 @@ L1:
         ' A chart without a title raises on ChartTitle, so Err.Number is tested instead of the
         ' object.
         If Err.Number = 0 Then
-            strTitle = "Title: " & oChartTitle.Text & vbCrLf
             If boolReplaceMe Then
                 oChartTitle.Text = GetFromList(oChartTitle.Text.ToString, varPhraseList, False)
                 intSwapsMade = intSwapsMade + 1
@@ -3226,9 +3192,9 @@ L1:
 
         ' -- primary and secondary axis titles of each axis type
         For intAxisIndex = 1 To 3
-            For intAxisType = 1 To 2
+            For intGroupIndex = 1 To 2
                 intAxisGroup = Excel.XlAxisGroup.xlPrimary
-                If intAxisType = 2 Then intAxisGroup = Excel.XlAxisGroup.xlSecondary
+                If intGroupIndex = 2 Then intAxisGroup = Excel.XlAxisGroup.xlSecondary
                 ' Three axis kinds (category, value, series) in primary and secondary groups give
                 ' six reads. A missing axis or title raises and is skipped by the Err test.
                 oAxis = oChart.Axes(Choose(intAxisIndex, Excel.XlAxisType.xlCategory, Excel.XlAxisType.xlValue, Excel.XlAxisType.xlSeriesAxis), intAxisGroup)
@@ -3269,10 +3235,10 @@ L1:
         '
         Dim intSubList As Integer
         Dim intCount As Integer = 0
-        Dim strPhraseElement, strT, strHead, strSegmentFunction, strAddress, strSegmentName As String
-        Dim strAddressPrefix, strFirstSegment, strSegmentKey As String
+        Dim strPhraseElement, strHead, strSegmentFunction, strNewPhrase, strSegmentName As String
+        Dim strFirstSegment, strSegmentKey As String
         If strPhrase.IndexOf("&") >= 0 Then
-            strAddress = ""
+            strNewPhrase = ""
 
             intCount = 0
             Dim strWork() As String = strPhrase.Split(New [Char]() {"&"c})
@@ -3282,7 +3248,7 @@ L1:
                 ' first piece adds nothing.
                 If strWork(intSubList).Length < 2 OrElse IsNumeric(strWork(intSubList)) Then
                     ' -- codes without text are kept as they are
-                    If intSubList > 0 Then strAddress = strAddress & "&" & strWork(intSubList)
+                    If intSubList > 0 Then strNewPhrase = strNewPhrase & "&" & strWork(intSubList)
                 Else
                     strPhraseElement = strWork(intSubList)
                     strSegmentKey = strPhraseElement.Substring(0, 1)
@@ -3307,19 +3273,19 @@ L1:
                             strSegmentFunction = strPhraseElement.Substring(1)
                         End If
                         strHead = BuildPhraseFromParts(strSegmentFunction, False, ",", varPhraseList)
-                        strAddress = strAddress & "&" & strSegmentName & strFirstSegment & strHead
+                        strNewPhrase = strNewPhrase & "&" & strSegmentName & strFirstSegment & strHead
                     Else
                         ' Text before the first & carries no code letter and is looked up whole.
-                        strAddress = strAddress & BuildPhraseFromParts(strPhraseElement, False, ",", varPhraseList)
+                        strNewPhrase = strNewPhrase & BuildPhraseFromParts(strPhraseElement, False, ",", varPhraseList)
                     End If
 
                 End If
             Next
         Else
-            strAddress = BuildPhraseFromParts(strPhrase, False, ",", varPhraseList)
+            strNewPhrase = BuildPhraseFromParts(strPhrase, False, ",", varPhraseList)
         End If
 
-        HeaderFooterBuild = strAddress
+        HeaderFooterBuild = strNewPhrase
 
     End Function
 
@@ -3340,10 +3306,10 @@ L1:
         '    &N Total Page Count
         '    &F Document Name
         '
-        Dim x, intSubList, intCount As Integer
+        Dim intSubList, intCount As Integer
         Dim strHeaders() As String = {strPhrase} ' first element is always the argument itself
         Dim varWork() As String
-        Dim strT, strPhraseElement, strSegmentKey As String
+        Dim strT, strPhraseElement As String
 
         If strPhrase.IndexOf("&") >= 0 Then
             ' -- only produce the columns and not the group names
