@@ -84,11 +84,11 @@ Public Class ctsleuExcel
         Dim intColumn As Integer
         Dim rngCell As Excel.Range
         ' Only the top-left cell of the given range anchors the header row.
-        Dim rngTemp1 As Excel.Range = DirectCast(HeaderCell1.Cells(1, 1), Excel.Range)
+        Dim rngHeaderStart As Excel.Range = DirectCast(HeaderCell1.Cells(1, 1), Excel.Range)
 
         For intColumn = 0 To intColumnsInHeaders - 1
 
-            rngCell = rngTemp1.Offset(0, intColumn)
+            rngCell = rngHeaderStart.Offset(0, intColumn)
             If intColumn <= strHeaders.GetUpperBound(0) Then
                 rngCell.Value = strHeaders(intColumn)
             Else
@@ -206,7 +206,7 @@ Public Class ctsleuExcel
                                  Optional ByRef pbBar As Windows.Forms.ProgressBar = Nothing) As String
         Dim intItem As Integer
         Dim strDroppedFiles() As String = Nothing
-        Dim strPatterns(0) As String
+        Dim strThisFile(0) As String
 
         'Drop, check for valid files 
         Dim strSelectedFile As String = ""
@@ -219,8 +219,8 @@ Public Class ctsleuExcel
                     oUtility.LoadProgressBar(pbBar, "Maximum", 1 + strDroppedFiles.Length)
                 End If
                 For intItem = 0 To strDroppedFiles.GetUpperBound(0)
-                    strPatterns(0) = strDroppedFiles(intItem)
-                    If oUtility.StringEndsLike(".xl", strPatterns, meltemexUtility.ComparisonModes.ssEndsWith) Then
+                    strThisFile(0) = strDroppedFiles(intItem)
+                    If oUtility.StringEndsLike(".xl", strThisFile, meltemexUtility.ComparisonModes.ssEndsWith) Then
                         If Not OpenExcelFile _
                         (strDroppedFiles(intItem), _
                           boolForceMacrosOff, _
